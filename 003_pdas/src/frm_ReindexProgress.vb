@@ -1,0 +1,5 @@
+''' <summary>
+''' Controls and layout come from the Designer partial; put hand-written code here.
+''' </summary>
+Public Class frm_ReindexProgress
+End Class
