@@ -90,6 +90,12 @@ Public Class cls_Histogram
 
     End Sub
     ''' <summary>
+    ''' Euclidean distance rounded to a whole number, e.g. (0,0) to (3,4) gives 5.
+    ''' </summary>
+    Private Function _euc_Distance_int(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer) As Integer
+        Return CInt(Math.Sqrt((x1 - x2) ^ 2 + (y1 - y2) ^ 2))
+    End Function
+    ''' <summary>
     ''' Builds bands between neighbouring cut lines. Left-edge cut k runs from (0, k*b) to (w - k*a,
     ''' h), so cut 0 is the main diagonal; top-edge cuts run from (k*a, 0) to (w, h - k*b).
     ''' </summary>

@@ -17,7 +17,7 @@ Public Class cls_Serializer
                 fs.Close()
             End SyncLock
         Catch ex As Exception
-            cls_GTC2.fs.lex(ex)
+            fs.lex(ex)
         End Try
     End Sub
 
@@ -35,7 +35,7 @@ Public Class cls_Serializer
             End SyncLock
 
         Catch ex As Exception
-            cls_GTC2.fs.lex(ex)
+            fs.lex(ex)
             Return Nothing
         End Try
     End Function
