@@ -28,7 +28,8 @@ Public Class cls_TFIDFProcessor
             For iX As Integer = 3 To sa_temp.GetUpperBound(0) - 1
                 s_temp2 = s_temp2 + sa_temp(iX) + " "
             Next
-            t = s_temp2.Trim + t.Substring(21, t.Length - 21)
+            ' s_temp2 ends with one space more than the first 20 characters held.
+            t = s_temp2.Substring(0, Math.Max(0, s_temp2.Length - 1)) + t.Substring(20)
         End If
         t = mod_Diacritics._removeDiacritics(t)
         Dim tSB As New System.Text.StringBuilder

@@ -50,12 +50,12 @@ Public Class cls_Ellipse
         Return False
     End Function
     Private Sub _countEllipseFocusesLocation()
-        ' When the Y radius is not the larger, the foci keep their previous values.
-        If Math.Pow(Me.i_YRadius, 2) - Math.Pow(Me.i_XRadius, 2) <= 0 Then Exit Sub
-        If Math.Pow(Me.i_YRadius, 2) - Math.Pow(Me.i_XRadius, 2) <= 0 Then Exit Sub
         Dim rt_F As Integer = 0
+        Dim i_FociAngle As Integer = Me.i_Angle
         If Me.i_YRadius < Me.i_XRadius Then
             rt_F = Math.Sqrt((Math.Pow(Me.i_XRadius, 2) - Math.Pow(Me.i_YRadius, 2)))
+            ' A wider ellipse has its foci on the horizontal axis: the vertical pair turned by 90°.
+            i_FociAngle += 90
         Else
             ' Focal distance is sqrt(Y² - X²), e.g. 5 and 3 give 4; the foci start on the vertical
             ' axis.
@@ -64,11 +64,11 @@ Public Class cls_Ellipse
         Me.p_F1.X = 0
         Me.p_F1.Y = rt_F
 
-        Me.p_F1 = RotatePoint(Me.i_Angle, Me.p_F1)
+        Me.p_F1 = RotatePoint(i_FociAngle, Me.p_F1)
         Me.p_F2.X = 0
         Me.p_F2.Y = -rt_F
 
-        Me.p_F2 = RotatePoint(Me.i_Angle, Me.p_F2)
+        Me.p_F2 = RotatePoint(i_FociAngle, Me.p_F2)
 
         _AdjustAbsoluteLocation(Me.p_F1)
         _AdjustAbsoluteLocation(Me.p_F2)
@@ -136,7 +136,7 @@ Public Class cls_Ellipse
     End Function
 
     Public Function _getCoordinateByAngle(ByVal dbl_Angle As Double, ByVal i_Distance As Double) As Point
-        dbl_Angle = Math.PI / 180
+        dbl_Angle = dbl_Angle * Math.PI / 180
         Dim p As New Point
         p = New Point(i_Distance * Math.Cos(dbl_Angle), i_Distance * Math.Sin(dbl_Angle))
 

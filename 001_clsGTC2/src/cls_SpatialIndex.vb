@@ -64,7 +64,12 @@ Public Class cls_SpatialIndex 'this spatial indexing scheme was based upon the w
     Public Function _get_all_neighbours(sp As cls_SimPoint) As List(Of cls_SimPoint)
         Dim l As New List(Of cls_SimPoint)
         Dim sph = _GetSpatialHashPoint(sp.p)
-        l.AddRange(_get_indexed_points(sph))
+        ' The point's own cell and the 8 cells around it.
+        For dx As Integer = -1 To 1
+            For dy As Integer = -1 To 1
+                l.AddRange(_get_indexed_points(New Point(sph.X + dx, sph.Y + dy)))
+            Next
+        Next
         Return l
     End Function
 

@@ -137,7 +137,7 @@ Public Class cls_Text_ex
                     ' sentence of 5 words (upper bound 4), start 3 takes words 3 and 4 and then
                     ' word 0 of the next sentence (idx = 5 - 4 - 1 = 0).
                     Dim idx As Integer = (i - s_words.GetUpperBound(0) - 1)
-                    If s_pre.GetUpperBound(0) - 1 < idx Then
+                    If s_pre.GetUpperBound(0) < idx Then
                         Exit For
                     End If
                     If i < df Then
@@ -191,8 +191,11 @@ Public Class cls_Text_ex
                 Exit Sub
             End If
 
+            ' The stored text and hash are the sorted ones; the caller's builder stays as it is.
             If ptr_gs.cls_Parameters.b_DoFPAlphaSort = True Then
-                _alpha_sort_FP(sb)
+                Dim sb_sorted As New Text.StringBuilder(.s_FP)
+                _alpha_sort_FP(sb_sorted)
+                .s_FP = sb_sorted.ToString
             End If
 
             .cls_Sentence = s
@@ -293,7 +296,7 @@ Public Class cls_Text_ex
     Public Function _get_Sentence_by_offset(ByVal i_offset As Integer) As cls_Sentence
         Dim s As cls_Sentence
         For Each s In lst_Sentences
-            If i_offset >= s.i_Offset Then
+            If i_offset >= s.i_Offset AndAlso i_offset < s.i_Offset + s._length Then
                 Return s
             End If
         Next
@@ -418,7 +421,7 @@ Public Class cls_Text_ex
         Dim words_count As Integer = 0
         Dim s As cls_Sentence
         For Each s In Me.lst_Sentences
-            words_count += s.sa_words.GetUpperBound(0) - 1
+            words_count += s.sa_words.GetUpperBound(0) + 1
         Next
         i_WordsCount = words_count
     End Sub
@@ -505,6 +508,8 @@ Public Class cls_Text_ex
                         Exit For
                     End If
                 Next
+                ' Only spaces follow up to the end of the text: no sentence starts here.
+                If j = Me.s_OriginalText.Length Then Exit While
                 li_breaks.Add(start_pos)
                 Dim search_offset As Integer = 0
                 While True

@@ -53,14 +53,14 @@ Friend Module mod_rect_merger
                 '2:     [    ]            
                 '3:           []   
                 '  :     [ ]          
-                r2.Width = (r2.X + r2.Width) - (r1.X + r1.Width)
-                r2.X = r1.X + r1.Width
+                r2.Width = r1.X - r2.X
             Case en_rect_merge.right_merge
                 '1:     [     ]          
                 '2:           [    ]  
                 '3:           []              
                 '  :        [  ]   
-                r1.Width = r2.X - r1.X
+                r2.Width = (r2.X + r2.Width) - (r1.X + r1.Width)
+                r2.X = r1.X + r1.Width
                 '                     r1:     [      ]
                 '                     r2:           []
                 '                     r3:     []
