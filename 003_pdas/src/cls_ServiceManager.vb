@@ -40,13 +40,7 @@ Public Class cls_ServiceManager
     ''' Stops the service unless it is already stopped, then starts it.
     ''' </summary>
     Public Sub _restart_service(ByVal s_service_name As String)
-        Using sc As New ServiceController(s_service_name)
-            If sc.Status <> ServiceControllerStatus.Stopped Then
-                sc.Stop()
-                sc.WaitForStatus(ServiceControllerStatus.Stopped, ts_wait)
-            End If
-            sc.Start()
-            sc.WaitForStatus(ServiceControllerStatus.Running, ts_wait)
-        End Using
+        If _service_status(s_service_name) <> ServiceControllerStatus.Stopped.ToString Then _stop_service(s_service_name)
+        _start_service(s_service_name)
     End Sub
 End Class
