@@ -292,7 +292,7 @@ Partial Public Class frm_CC
         Try
             Dim OBJ As New ep_cls_pdas_Settings.cls_pdas_SettingsManager
             OBJ._GlobalSettings_Write(cls_PDAS_Settings)
-            MsgBox(gts(129), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, sSettingsFile) 'Settings have been saved successfully
+            MsgBox(gts(129), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, gts(99)) 'Settings have been saved successfully
         Catch ex As Exception
             lex(ex)
         End Try
@@ -332,7 +332,7 @@ Partial Public Class frm_CC
         End If
         Return True
     End Function 'CheckIfIsAdmin
-    Private Sub frm_CC_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub frm_CC_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         tc_ControlPanels.Refresh()
     End Sub
 
@@ -377,27 +377,27 @@ Partial Public Class frm_CC
             Case 3  'documents
                 ' Selecting the documents tab reruns the search from the start each time it is
                 ' shown.
-                cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._FromStart)
+                gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._FromStart)
         End Select
     End Sub
     Private Sub cb_Search_Click(sender As Object, e As EventArgs) Handles cb_Search.Click
-        cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._FromStart)
+        gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._FromStart)
     End Sub
 
     Private Sub cb_OpenSelected_Click(sender As Object, e As EventArgs) Handles cb_OpenSelected.Click
-        cls_DocManager.OpenFirstSelected()
+        gd.cls_DocManager.OpenFirstSelected()
     End Sub
 
     Private Sub cb_ExportSelected_Click(sender As Object, e As EventArgs) Handles cb_ExportSelected.Click
-        cls_DocManager.ExportFirstSelected()
+        gd.cls_DocManager.ExportFirstSelected()
     End Sub
 
     Private Sub cb_DeleteSelected_Click(sender As Object, e As EventArgs) Handles cb_DeleteSelected.Click
-        cls_DocManager.DeleteSelected()
+        gd.cls_DocManager.DeleteSelected()
     End Sub
 
     Private Sub cb_DeleteSearched_Click(sender As Object, e As EventArgs) Handles cb_DeleteSearched.Click
-        cls_DocManager.DeleteSearched()
+        gd.cls_DocManager.DeleteSearched()
     End Sub
 
     Private Sub cb_ImportDocuments_Click(sender As Object, e As EventArgs) Handles cb_ImportDocuments.Click
@@ -412,11 +412,11 @@ Partial Public Class frm_CC
     End Sub
 
     Private Sub cb_Next_Click(sender As Object, e As EventArgs) Handles cb_Next.Click
-        cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Next)
+        gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Next)
     End Sub
 
     Private Sub cb_Previous_Click(sender As Object, e As EventArgs) Handles cb_Previous.Click
-        cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Previous)
+        gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Previous)
     End Sub
     Private Sub tp2_DatabaseControl_Click(sender As Object, e As EventArgs) Handles tp3_DB_Services_Control.Click
         gb_DatabaseCommands.Enabled = True
@@ -537,7 +537,7 @@ Partial Public Class frm_CC
         frm_Reg._ShowRegScreen(Me)
     End Sub
 
-    Private Sub frm_CC_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub frm_CC_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.Control And e.KeyCode = Keys.A Then
             Dim x As ListViewItem
             For Each x In lv_SearchedDocs.lv.Items

@@ -4,7 +4,6 @@ Imports pdas.cls_PDAS_DB_manager
 Partial Public Class frm_CC
     Inherits System.Windows.Forms.Form
 
-    Public b_is_online As Boolean
 
 #Region "Services START/STOP/DEINSTALL"
 

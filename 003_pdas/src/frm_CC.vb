@@ -21,10 +21,6 @@ Partial Public Class frm_CC
     Friend WithEvents cb_doc_max_pt_size_MBs As System.Windows.Forms.ComboBox
     Friend WithEvents cb_doc_max_raw_size_MBs As System.Windows.Forms.ComboBox
     Friend WithEvents gb_misc_settings As System.Windows.Forms.GroupBox
-    Private WithEvents tmr_DiagnosticsLoader As System.Windows.Forms.Timer
-    Private WithEvents tmr_SubscriptionChecker As System.Windows.Forms.Timer
-    Private WithEvents tmr_ServerStatusPoller As System.Windows.Forms.Timer
-    Private WithEvents tmr_2ndInstanceActivator As System.Windows.Forms.Timer
 
     ''' <summary>
     ''' Errors are swallowed so a failed poll does not raise an exception every 500 ms. The next
@@ -45,7 +41,7 @@ Partial Public Class frm_CC
     ''' The close button only hides the window and cancels the close. The form really closes only
     ''' once b_KillAll is set, so the app keeps running in the tray.
     ''' </summary>
-    Private Sub frm_CC_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frm_CC_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             If Not b_KillAll Then
                 Me.Hide()
@@ -57,7 +53,7 @@ Partial Public Class frm_CC
         End Try
     End Sub
 
-    Private Sub frm_CC_Load(sender As Object, e As EventArgs)
+    Private Sub frm_CC_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The queue grid headers are also set up in LL, before MainStratup fills anything.
         LL() 'localize first
         MainStratup()
@@ -418,7 +414,7 @@ Partial Public Class frm_CC
             cb_db_mgmt_ErazeDatabase.Text = gts(133)
             cb_db_mgmt_CleanMainQueue.Text = gts(138)
             cb_db_mgmt_DeleteAllSearchResults.Text = gts(141)
-            cls_DocManager.init()
+            gd.cls_DocManager.init()
             gb_SearchDocs.Text = gts(173)
             rb_ByName.Text = gts(174)
             rb_ByDate.Text = gts(175)

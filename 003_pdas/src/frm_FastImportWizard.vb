@@ -18,9 +18,9 @@ Public Class frm_FastImportWizard
     Private Sub tmr_LogUpdater_Tick(sender As Object, e As EventArgs) Handles tmr_LogUpdater.Tick
         Try
             With Me.lb_Log
-                If cls_DocManager.stk_FE_Log.Count <> 0 Then
-                    While cls_DocManager.stk_FE_Log.Count > 0
-                        .Items.Add(cls_DocManager.stk_FE_Log.Pop.ToString)
+                If gd.cls_DocManager.stk_FE_Log.Count <> 0 Then
+                    While gd.cls_DocManager.stk_FE_Log.Count > 0
+                        .Items.Add(gd.cls_DocManager.stk_FE_Log.Pop.ToString)
                     End While
                     ' Any error in a tick is swallowed so the timer never raises a dialog.
                     .SelectedIndex = .Items.Count - 1
@@ -35,7 +35,7 @@ Public Class frm_FastImportWizard
             cb_StartFastImport.Enabled = False
             tc_FastImport.SelectedIndex = 0
             '------------------------- -------------------------- -------------------------- ------------------- 
-            If cls_DocManager.b_FI_is_in_progress = False Then
+            If gd.cls_DocManager.b_FI_is_in_progress = False Then
                 '---------------------------------Disk space & DB integrity check!--- 
                 Dim i_SourceFilesCount As Integer = 0
                 Dim i_DBSourcesCount As Integer = 0
@@ -120,10 +120,10 @@ Public Class frm_FastImportWizard
                 cls_PDAS_Settings.b_use_7zip_for_doc_storage = False
                 ' enable fast import
                 'And do action:
-                cls_DocManager.b_FI_is_in_progress = True
+                gd.cls_DocManager.b_FI_is_in_progress = True
                 ' The in-progress flag is set before this call, so the next click on the same
                 ' button takes the stop branch.
-                cls_DocManager._FastImport_start(tb_FastImportFolder.Text)
+                gd.cls_DocManager._FastImport_start(tb_FastImportFolder.Text)
                 ' chg gui state
                 cb_StartFastImport.Image = New Bitmap(My.Resources.Resource1.pdas_doc_manager_import_stop)
                 ' The button is enabled again because it now serves as the stop button.
@@ -131,12 +131,12 @@ Public Class frm_FastImportWizard
                 cb_open_import_log.Enabled = False
             Else
                 ' nop manual override
-                cls_DocManager.b_ManualAbortFastImport = True
+                gd.cls_DocManager.b_ManualAbortFastImport = True
                 ' Both the doc manager and the indexer get their own abort flag; setting only one
                 ' would leave the other running.
-                cls_DocManager.cls_Indexer2.b_ManualAbort = True
+                gd.cls_DocManager.cls_Indexer2.b_ManualAbort = True
                 'and do - stop fast import!
-                cls_DocManager.b_FI_is_in_progress = False
+                gd.cls_DocManager.b_FI_is_in_progress = False
                 ' chg gui state
                 cb_StartFastImport.Image = New Bitmap(My.Resources.Resource1.pdas_doc_manager_import_start4)
                 cb_open_import_log.Enabled = True

@@ -26,12 +26,12 @@ Public Class frm_Splash
         Try
             Dim _cls_pdas_SettingsManager As New ep_cls_pdas_Settings.cls_pdas_SettingsManager
             _cls_pdas_SettingsManager._GlobalSettings_Read(cls_PDAS_Settings)
-            SetLocatizarion()
+            SetLocatizarion(0)
             InitLogging()
-            l(gts(gt_Log_INIT_Started) & s_MainLogFnp)
+            l(gts(9) & s_MainLogFnp)
 
             With tmr_Loader
-                .Interval = t_500ms
+                .Interval = 500
                 .Enabled = True
             End With
             Refresh()
