@@ -18,6 +18,7 @@ Public Class Start_Tests
         Dim s_root As String = Path.Combine(s_dir, "root")
         Assert.Contains(gts(9) & s_root & "\PDAS_CC_log.txt", File.ReadAllText(Path.Combine(s_root, "PDAS_CC_log.txt")))
         Assert.Contains("xdg-open " & gts(305), File.ReadAllText(Path.Combine(s_dir, "stubs.log")))
+        Directory.Delete(s_dir, True)
     End Sub
 
     ''' <summary>The child run: the splash as My.Application shows it; OK on the refusal must End.</summary>
