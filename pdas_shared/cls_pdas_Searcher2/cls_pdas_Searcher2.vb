@@ -44,7 +44,7 @@ Namespace cls_pdas_Searcher2
                 For Each i_doc_id As Integer In dic_matches.Keys
                     Dim lst_m As List(Of cls_PSection) = dic_matches(i_doc_id).Values.ToList
                     If lst_m.Select(Function(m) m.i_od_Offset).Distinct.Count >= Math.Max(1, i_min_shared_fps) Then
-                        cls_DSR.lst_SuspectedDocs.Add(New cls_SuspectedDoc With {.l_doc_id = i_doc_id, .lst_FPSections = _merge_sections(lst_m)})
+                        cls_DSR.lst_SuspectedDocs.Add(New cls_SuspectedDoc With {.l_doc_id = i_doc_id, .lst_FPSections = _merge_sections(lst_m, s_text)})
                     End If
                 Next
                 cls_DSR.lst_SuspectedDocs.Sort(Function(a, b) b.lst_FPSections.Sum(Function(p) p.i_od_Length).CompareTo(a.lst_FPSections.Sum(Function(p) p.i_od_Length)))
@@ -99,13 +99,21 @@ Namespace cls_pdas_Searcher2
 
         ''' <summary>
         ''' Joins shared fingerprints into sections: in the order of the searched text, one that
-        ''' starts inside a section in both texts extends it.
+        ''' runs on from a section in both texts extends it. It runs on when it starts inside the
+        ''' section in both texts, or after it by the same distance in both with nothing but
+        ''' spaces and punctuation between (clsGTC2 makes no n-gram across a short sentence).
         ''' </summary>
-        Private Shared Function _merge_sections(ByVal lst_m As List(Of cls_PSection)) As List(Of cls_PSection)
+        Private Shared Function _merge_sections(ByVal lst_m As List(Of cls_PSection), ByVal s_text As String) As List(Of cls_PSection)
             Dim lst_sections As New List(Of cls_PSection)
             For Each m As cls_PSection In lst_m.OrderBy(Function(p) p.i_od_Offset).ThenBy(Function(p) p.i_sd_Offset)
-                Dim c As cls_PSection = lst_sections.FindLast(Function(p) m.i_od_Offset <= p.i_od_Offset + p.i_od_Length AndAlso
-                                                                  m.i_sd_Offset >= p.i_sd_Offset AndAlso m.i_sd_Offset <= p.i_sd_Offset + p.i_sd_Length)
+                Dim c As cls_PSection = lst_sections.FindLast(
+                    Function(p)
+                        Dim i_od_gap As Integer = m.i_od_Offset - (p.i_od_Offset + p.i_od_Length)
+                        Dim i_sd_gap As Integer = m.i_sd_Offset - (p.i_sd_Offset + p.i_sd_Length)
+                        If m.i_sd_Offset < p.i_sd_Offset Then Return False
+                        If i_od_gap <= 0 Then Return i_sd_gap <= 0
+                        Return i_sd_gap = i_od_gap AndAlso Not s_text.Substring(m.i_od_Offset - i_od_gap, i_od_gap).Any(Function(ch) Char.IsLetterOrDigit(ch))
+                    End Function)
                 If c Is Nothing Then
                     lst_sections.Add(New cls_PSection With {.i_od_Offset = m.i_od_Offset, .i_od_Length = m.i_od_Length,
                                                             .i_sd_Offset = m.i_sd_Offset, .i_sd_Length = m.i_sd_Length})
