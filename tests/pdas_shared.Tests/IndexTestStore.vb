@@ -10,7 +10,7 @@ Public Class IndexTestStore
 
     Public Const s_lighthouse As String =
         "The old lighthouse keeper climbed the spiral stairs every evening at dusk. He polished the great brass lens until it shone like a second moon. " &
-        "Ships passing the northern reef relied on that steady beam to avoid the hidden rocks. In winter the storms rattled the iron railings and covered the windows with salt." & vbCrLf &
+        "Ships passing the northern reef relied on that steady beam to avoid the hidden rocks. Always lit. Never dark. In winter the storms rattled the iron railings and covered the windows with salt." & vbCrLf &
         "His daughter kept a careful log of every vessel that sailed past the headland. Years later she wrote a book about the lonely tower and its patient guardian."
 
     Public ReadOnly settings As New ep_cls_pdas_Settings.cls_PDAS_Settings

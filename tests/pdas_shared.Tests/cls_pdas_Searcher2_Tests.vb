@@ -26,7 +26,7 @@ Public Class cls_pdas_Searcher2_Tests
     <Fact>
     Public Sub Copied_and_quoted_passages_are_found_in_their_source()
         Dim src = st._index(IndexTestStore.s_lighthouse, "lighthouse.txt")
-        Dim p1 As String = "Ships passing the northern reef relied on that steady beam to avoid the hidden rocks. In winter the storms rattled the iron railings and covered the windows with salt."
+        Dim p1 As String = "Ships passing the northern reef relied on that steady beam to avoid the hidden rocks. Always lit. Never dark. In winter the storms rattled the iron railings and covered the windows with salt."
         Dim p2 As String = "His daughter kept a careful log of every vessel that sailed past the headland."
         Dim s_text As String = "Our report begins with a short note about coastal history. " & p1 &
                                " As one witness put it, """ & p2 & """ Modern satellites have replaced most of these towers today."
