@@ -24,37 +24,37 @@ Public Class cls_PorterStemmer
         Dim w As String = _step1a(s)
         w = _step1b(w)
         ' Step 1c: a final y becomes i when the stem has a vowel.
-        If w.EndsWith("y") AndAlso _has_vowel(w.Substring(0, w.Length - 1)) Then w = w.Substring(0, w.Length - 1) & "i"
+        If w.EndsWith("y", StringComparison.Ordinal) AndAlso _has_vowel(w.Substring(0, w.Length - 1)) Then w = w.Substring(0, w.Length - 1) & "i"
         w = _apply_rules(w, sa_Step2, 0)
         w = _apply_rules(w, sa_Step3, 0)
         w = _apply_rules(w, sa_Step4, 1)
         ' Step 5a: a final e goes when m > 1, or when m = 1 and the stem does not end consonant-vowel-consonant.
-        If w.EndsWith("e") Then
+        If w.EndsWith("e", StringComparison.Ordinal) Then
             Dim s_stem As String = w.Substring(0, w.Length - 1)
             Dim m As Integer = _measure(s_stem)
             If m > 1 OrElse (m = 1 AndAlso Not _ends_cvc(s_stem)) Then w = s_stem
         End If
         ' Step 5b: a final double l becomes single when m > 1.
-        If _measure(w) > 1 AndAlso _ends_double_consonant(w) AndAlso w.EndsWith("l") Then w = w.Substring(0, w.Length - 1)
+        If _measure(w) > 1 AndAlso _ends_double_consonant(w) AndAlso w.EndsWith("l", StringComparison.Ordinal) Then w = w.Substring(0, w.Length - 1)
         Return w
     End Function
 
     Private Function _step1a(ByVal w As String) As String
-        If w.EndsWith("sses") OrElse w.EndsWith("ies") Then Return w.Substring(0, w.Length - 2)
-        If w.EndsWith("ss") Then Return w
-        If w.EndsWith("s") Then Return w.Substring(0, w.Length - 1)
+        If w.EndsWith("sses", StringComparison.Ordinal) OrElse w.EndsWith("ies", StringComparison.Ordinal) Then Return w.Substring(0, w.Length - 2)
+        If w.EndsWith("ss", StringComparison.Ordinal) Then Return w
+        If w.EndsWith("s", StringComparison.Ordinal) Then Return w.Substring(0, w.Length - 1)
         Return w
     End Function
 
     Private Function _step1b(ByVal w As String) As String
-        If w.EndsWith("eed") Then
+        If w.EndsWith("eed", StringComparison.Ordinal) Then
             If _measure(w.Substring(0, w.Length - 3)) > 0 Then Return w.Substring(0, w.Length - 1)
             Return w
         End If
         Dim s_stem As String
-        If w.EndsWith("ed") Then
+        If w.EndsWith("ed", StringComparison.Ordinal) Then
             s_stem = w.Substring(0, w.Length - 2)
-        ElseIf w.EndsWith("ing") Then
+        ElseIf w.EndsWith("ing", StringComparison.Ordinal) Then
             s_stem = w.Substring(0, w.Length - 3)
         Else
             Return w
@@ -62,7 +62,7 @@ Public Class cls_PorterStemmer
         If Not _has_vowel(s_stem) Then Return w
         ' After ed or ing is removed: at, bl, iz take an e back; a double consonant other than l, s, z
         ' loses one letter; a short stem (m = 1, consonant-vowel-consonant) takes an e.
-        If s_stem.EndsWith("at") OrElse s_stem.EndsWith("bl") OrElse s_stem.EndsWith("iz") Then Return s_stem & "e"
+        If s_stem.EndsWith("at", StringComparison.Ordinal) OrElse s_stem.EndsWith("bl", StringComparison.Ordinal) OrElse s_stem.EndsWith("iz", StringComparison.Ordinal) Then Return s_stem & "e"
         If _ends_double_consonant(s_stem) AndAlso "lsz".IndexOf(s_stem(s_stem.Length - 1)) < 0 Then
             Return s_stem.Substring(0, s_stem.Length - 1)
         End If
@@ -72,11 +72,11 @@ Public Class cls_PorterStemmer
 
     Private Function _apply_rules(ByVal w As String, ByVal sa_rules(,) As String, ByVal i_MinMeasure As Integer) As String
         For i As Integer = 0 To sa_rules.GetUpperBound(0)
-            If Not w.EndsWith(sa_rules(i, 0)) Then Continue For
+            If Not w.EndsWith(sa_rules(i, 0), StringComparison.Ordinal) Then Continue For
             Dim s_stem As String = w.Substring(0, w.Length - sa_rules(i, 0).Length)
             If _measure(s_stem) <= i_MinMeasure Then Return w
             ' "ion" goes only after s or t.
-            If sa_rules(i, 0) = "ion" AndAlso Not (s_stem.EndsWith("s") OrElse s_stem.EndsWith("t")) Then Return w
+            If sa_rules(i, 0) = "ion" AndAlso Not (s_stem.EndsWith("s", StringComparison.Ordinal) OrElse s_stem.EndsWith("t", StringComparison.Ordinal)) Then Return w
             Return s_stem & sa_rules(i, 1)
         Next
         Return w
