@@ -159,7 +159,7 @@ LABEL_MySQL_connection_recovery:
                                     cls_Doc.pen_DocStatus = pen_DocStatus.processed_w_errors
                                     gd.l("doc already indexed: " & cls_Doc.s_Title & gts(172) & cls_Doc.s_MD5)
                                 Else
-                                    If Not _check_if_out_of_quota_mass_indexing(1) < 0 Then
+                                    If Not _check_if_out_of_quota_mass_indexing(1) > 0 Then
                                         gd.l("enter: _index_single_document")
                                         _index_single_document(cls_Doc)
                                     Else
@@ -237,7 +237,7 @@ LABEL_FailWholeSession:
 
     End Sub
 
-    Public Function _status_enum_to_desc(ByVal en_value As pen_DocStatus) As String
+    Public Function _status_enum_to_desc(ByVal en_value As pen_DocErrors) As String
         Dim s_message As String
 
         s_message = System.Enum.GetName(en_value.GetType, en_value)
@@ -265,7 +265,7 @@ LABEL_FailWholeSession:
 
 
         End Select
-        Return cls_dlrc.ToString()
+        Return cls_dlrc.pen_error.ToString()
     End Function
 
     Private Sub _index_single_document(ByVal d As cls_pdas_shared.cls_Document)
@@ -305,7 +305,7 @@ LABEL_FailWholeSession:
 
     Private Function _check_if_out_of_quota_mass_indexing(ByVal i_docs_to_index As Integer) As Integer
         Dim s_command As String = "SELECT COUNT(*) FROM _documents_indexed"
-        Dim i_size As Integer = CInt(gd.cls_QM.cls_DBM.cls_MySQL_indexer.sql_ExecuteNonQuery(s_command)) + i_docs_to_index
+        Dim i_size As Integer = CInt(Me.cls_DBM.cls_MySQL_indexer.sql_ExecuteScalar(s_command)) + i_docs_to_index
 
 
         If i_size > _get_pdas_capacity() Then

@@ -3,8 +3,8 @@ Imports System.Text
 Imports System.Net
 Imports System.Timers
 ''' <summary>
-''' Sends "pdas server:&lt;port&gt;" every 500 ms to UDP port 11000 on the limited broadcast
-''' address, so clients on the local network can find the service.
+''' Sends "pdas server:&lt;port&gt;" every 500 ms to UDP port 11000 at the address setting
+''' (s_UDPBroadCastAddress), so clients can find the service.
 ''' </summary>
 Public Class cls_UDP_Beacon
 
@@ -15,7 +15,7 @@ Public Class cls_UDP_Beacon
         Try
             Dim udpSocket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
             udpSocket.EnableBroadcast = True
-            Dim broadcast As IPAddress = IPAddress.Parse("255.255.255.255")
+            Dim broadcast As IPAddress = IPAddress.Parse(cls_PDAS_Settings.s_UDPBroadCastAddress)
 
             '// 2) data to send
             Dim sendbuf As Byte() = Encoding.ASCII.GetBytes(s_Message)

@@ -4,7 +4,7 @@ Public Class cls_XMLResultWriter
     Private s_xml_Tail As String = "</document>"
     Private s_fnp As String = ""
 
-    Private s_xml_Item As String = "<feature name=+detected-plagiarism+ this_offset=+[this_offset]+ this_length=+[this_length]+ source_reference=+[source_reference]+ source_reference=+[source_title]+ source_offset=+[source_offset]+ source_length=+[source_length]+/>".Replace("+", """")
+    Private s_xml_Item As String = "<feature name=+detected-plagiarism+ this_offset=+[this_offset]+ this_length=+[this_length]+ source_reference=+[source_reference]+ source_title=+[source_title]+ source_offset=+[source_offset]+ source_length=+[source_length]+/>".Replace("+", """")
 
     Public Sub SaveResultAsXML(ByVal oa_Found_PDs As List(Of cls_PlagDesc), ByVal cls_iCurDoc As cls_pdas_shared.cls_Document)
 
