@@ -295,6 +295,7 @@ LABEL_FailWholeSession:
         Dim b_found_ As Boolean = False
         Dim s_error As String = ""
         Me.cls_pdas_Searcher2._search_document_sync(d, b_found_, s_error, cls_mysql, gd.cls_PDAS_Settings, 3)
+        Call New cls_ResultProcessor().ProcessResult(Me.cls_pdas_Searcher2.cls_DSR, d)
 
         Me.cls_pdas_Searcher2 = Nothing
 
@@ -328,6 +329,7 @@ LABEL_FailWholeSession:
 
             Dim reg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server", False)
             Dim cmd_val As Object = reg.GetValue("command", "")
+            reg.Close()
 
             b_result = True
 
