@@ -295,6 +295,7 @@ LABEL_FailWholeSession:
         Dim b_found_ As Boolean = False
         Dim s_error As String = ""
         Me.cls_pdas_Searcher2._search_document_sync(d, b_found_, s_error, cls_mysql, gd.cls_PDAS_Settings, 3)
+        d.pen_DocStatus = If(s_error = "", pen_DocStatus.Finished, pen_DocStatus.processed_w_errors)
         Call New cls_ResultProcessor().ProcessResult(Me.cls_pdas_Searcher2.cls_DSR, d)
 
         Me.cls_pdas_Searcher2 = Nothing

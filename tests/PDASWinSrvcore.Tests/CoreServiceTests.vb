@@ -25,12 +25,16 @@ Public Class CoreServiceTests
         "After a long debate the committee asked for an independent survey before any money is spent."
 
     Private Sub _start_core(Optional ByVal b_beacon As Boolean = False)
+        _write_settings(b_beacon)
+        gd._g_init(True)
+    End Sub
+
+    Private Sub _write_settings(Optional ByVal b_beacon As Boolean = False)
         Directory.CreateDirectory(s_dir)
         ChDir(s_dir)
         Dim settings As New ep_cls_pdas_Settings.cls_PDAS_Settings With {.s_DB_connection_string = s_conn,
             .s_pdas_db_root = Path.Combine(s_dir, "data"), .b_isUDPBroadCastServerActive = b_beacon, .i_PDAS_Port = 4242}
         Call New ep_cls_pdas_Settings.cls_pdas_SettingsManager()._GlobalSettings_Write(settings)
-        gd._g_init(True)
     End Sub
 
     ''' <summary>
@@ -71,9 +75,11 @@ Public Class CoreServiceTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If gd.cls_QM IsNot Nothing Then gd.cls_QM._stop()
         If gd.cls_UDP_Beacon IsNot Nothing Then gd.cls_UDP_Beacon._stop()
-        _wait_for(Function() Not gd.cls_QM.b_IsBuisy)
+        If gd.cls_QM IsNot Nothing Then
+            gd.cls_QM._stop()
+            _wait_for(Function() Not gd.cls_QM.b_IsBuisy)
+        End If
         ChDir(s_old_dir)
         Try
             Directory.Delete(s_dir, True)
@@ -153,20 +159,36 @@ Public Class CoreServiceTests
     End Sub
 
     <Fact>
-    Public Sub Registry_reinit_is_picked_up_and_cleared()
-        _start_core()
-        Dim old_qm As cls_QM = gd.cls_QM
-        Call New ep_cls_pdas_Settings.cls_pdas_SettingsManager()._reg_value_write("command", "reinit")
-
-        Assert.True(_wait_for(Function() gd.cls_QM IsNot old_qm), "reinit was not picked up")
-        Assert.True(_wait_for(Function()
-                                  Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server")
-                                      Return CStr(k.GetValue("command")) = ""
-                                  End Using
-                              End Function), "the command was not cleared")
-        ' the new queue manager works the queue
-        _queue(1, "scan.pdf", pen_DocAction.Index, "%PDF-1.4")
-        _wait_queue_empty()
+    Public Sub Service_picks_up_and_clears_a_reinit_written_by_another_process()
+        ' The core runs under mono-service as the README starts it; this process writes the command,
+        ' as the control centre does.
+        _write_settings()
+        Dim s_log As String = Path.Combine(s_dir, "data", "PDAS_core_log.txt")
+        Dim f_logged As Func(Of String, Func(Of Boolean)) = Function(s) Function()
+                                                                          Try
+                                                                              Return File.ReadAllText(s_log).Contains(s)
+                                                                          Catch ex As IOException
+                                                                              Return False
+                                                                          End Try
+                                                                      End Function
+        Using p As Process = Process.Start(New ProcessStartInfo("mono-service", "--no-daemon -l:core.lock """ & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PDASWinSrvcore.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = s_dir})
+            Try
+                Assert.True(_wait_for(f_logged("enter: core._start")), "the service did not start")
+                Call New ep_cls_pdas_Settings.cls_pdas_SettingsManager()._reg_value_write("command", "reinit")
+                Assert.True(_wait_for(f_logged("svc reinit called!")), "reinit was not picked up")
+                Assert.True(_wait_for(Function()
+                                          Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server")
+                                              Return CStr(k.GetValue("command")) = ""
+                                          End Using
+                                      End Function), "the command was not cleared")
+                ' the new queue manager works the queue
+                _queue(1, "scan.pdf", pen_DocAction.Index, "%PDF-1.4")
+                _wait_queue_empty()
+            Finally
+                Process.Start("kill", p.Id.ToString).WaitForExit()
+                p.WaitForExit(10000)
+            End Try
+        End Using
     End Sub
 
     <Fact>
