@@ -183,7 +183,7 @@ Friend Module fs
     '__________________________________________________________
     Public Function fs_Trace2App(ByRef s_FN As String) As String
         ' Example: an assembly at "C:\app\core.exe" and "cfg\a.txt" give "C:\app\cfg\a.txt".
-        Return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\" & s_FN
+        Return IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) & "\" & s_FN
     End Function
     '_____________________________________________________________________
     Public Function fs_Trace2CurDir(ByRef s_FN As String) As String
