@@ -159,7 +159,7 @@ LABEL_MySQL_connection_recovery:
                                     cls_Doc.pen_DocStatus = pen_DocStatus.processed_w_errors
                                     gd.l("doc already indexed: " & cls_Doc.s_Title & gts(172) & cls_Doc.s_MD5)
                                 Else
-                                    If Not _check_if_out_of_quota_mass_indexing(1) < 0 Then
+                                    If Not _check_if_out_of_quota_mass_indexing(1) > 0 Then
                                         gd.l("enter: _index_single_document")
                                         _index_single_document(cls_Doc)
                                     Else
@@ -237,7 +237,7 @@ LABEL_FailWholeSession:
 
     End Sub
 
-    Public Function _status_enum_to_desc(ByVal en_value As pen_DocStatus) As String
+    Public Function _status_enum_to_desc(ByVal en_value As pen_DocErrors) As String
         Dim s_message As String
 
         s_message = System.Enum.GetName(en_value.GetType, en_value)
@@ -265,7 +265,7 @@ LABEL_FailWholeSession:
 
 
         End Select
-        Return cls_dlrc.ToString()
+        Return cls_dlrc.pen_error.ToString()
     End Function
 
     Private Sub _index_single_document(ByVal d As cls_pdas_shared.cls_Document)
@@ -295,6 +295,8 @@ LABEL_FailWholeSession:
         Dim b_found_ As Boolean = False
         Dim s_error As String = ""
         Me.cls_pdas_Searcher2._search_document_sync(d, b_found_, s_error, cls_mysql, gd.cls_PDAS_Settings, 3)
+        d.pen_DocStatus = If(s_error = "", pen_DocStatus.Finished, pen_DocStatus.processed_w_errors)
+        Call New cls_ResultProcessor().ProcessResult(Me.cls_pdas_Searcher2.cls_DSR, d)
 
         Me.cls_pdas_Searcher2 = Nothing
 
@@ -305,7 +307,7 @@ LABEL_FailWholeSession:
 
     Private Function _check_if_out_of_quota_mass_indexing(ByVal i_docs_to_index As Integer) As Integer
         Dim s_command As String = "SELECT COUNT(*) FROM _documents_indexed"
-        Dim i_size As Integer = CInt(gd.cls_QM.cls_DBM.cls_MySQL_indexer.sql_ExecuteNonQuery(s_command)) + i_docs_to_index
+        Dim i_size As Integer = CInt(Me.cls_DBM.cls_MySQL_indexer.sql_ExecuteScalar(s_command)) + i_docs_to_index
 
 
         If i_size > _get_pdas_capacity() Then
@@ -328,6 +330,7 @@ LABEL_FailWholeSession:
 
             Dim reg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server", False)
             Dim cmd_val As Object = reg.GetValue("command", "")
+            reg.Close()
 
             b_result = True
 
