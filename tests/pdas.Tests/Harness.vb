@@ -140,3 +140,52 @@ Public Class MsgBoxAnswerer
         tmr.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' The control centre behind the check (issue 7's tests): ShowCC shows frm_CC's default instance as the
+''' splash does; CloseCC stops its timers and the tray animation and disposes it. SqlRun works on the test
+''' database from outside the program.
+''' </summary>
+Public Module CC_Harness
+
+    ''' <summary>
+    ''' With b_running, first starts the three services the settings name through cls_ServiceManager
+    ''' (the stand-in's state files), so the first poll finds them all running. Then shows frm_CC and
+    ''' waits for that poll.
+    ''' </summary>
+    Public Function ShowCC(Optional ByVal b_running As Boolean = True) As frm_CC
+        If b_running Then
+            Dim sm As New cls_ServiceManager
+            sm._start_service(gd.cls_PDAS_Settings.s_PDAS_serviceTitle_MySQL)
+            sm._start_service(gd.cls_PDAS_Settings.s_PDAS_serviceTitle_Apache)
+            sm._start_service(gd.cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
+        End If
+        Dim f As frm_CC = pdas.My.MyProject.Forms.frm_CC
+        f.Visible = True
+        PumpUntil(Function() f.tb_MySQL_connections_count.Text <> "??", 5000)
+        Return f
+    End Function
+
+    ''' <summary>The form's timers are fields, not components: they would tick on after Dispose.</summary>
+    Public Sub CloseCC()
+        Dim bf As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
+        Dim f As frm_CC = pdas.My.MyProject.Forms.frm_CC
+        For Each fi As FieldInfo In GetType(frm_CC).GetFields(bf)
+            If fi.FieldType Is GetType(Timer) Then CType(fi.GetValue(f), Timer)?.Stop()
+        Next
+        CType(GetType(frm_CC).Assembly.GetType("pdas.mod_tray_icons").GetField("_tmr_Animator", bf).GetValue(Nothing), Timer).Stop()
+        pdas.My.MyProject.Forms.frm_CC = Nothing
+    End Sub
+
+    ''' <summary>Runs s_sql on the test database; vals are its parameters @p0, @p1 ...</summary>
+    Public Function SqlRun(ByVal s_sql As String, ParamArray vals() As Object) As Object
+        Using c As New MySql.Data.MySqlClient.MySqlConnection(gd.cls_PDAS_Settings.s_DB_connection_string)
+            c.Open()
+            Dim cmd As New MySql.Data.MySqlClient.MySqlCommand(s_sql, c)
+            For i As Integer = 0 To vals.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, vals(i))
+            Next
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+End Module
