@@ -197,9 +197,9 @@ Friend Module fs
             '---------------
             Dim l_idx As Integer = 0
 
-            l_idx = InStrRev(s_fnp, "\")
-            ' With no backslash InStrRev returns 0 and the whole string comes back; "C:\a\b.txt"
-            ' gives "b.txt".
+            l_idx = Math.Max(InStrRev(s_fnp, "\"), InStrRev(s_fnp, "/"))
+            ' With no separator InStrRev returns 0 and the whole string comes back; "C:\a\b.txt"
+            ' (or "/a/b.txt") gives "b.txt".
             GetFileTitleFromFNP = Right(s_fnp, s_fnp.Length - l_idx)
         Catch ex As Exception
             lex(ex, "")

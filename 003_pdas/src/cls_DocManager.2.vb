@@ -517,7 +517,7 @@ NoRecordsFound:
                     Exit Sub
                 End If
                 ' The CInt round trip throws on non-numeric text, and the Catch logs it.
-                Dim s_DBID As String = CStr(CInt(.SelectedItems(0).SubItems(1).Text))
+                Dim s_DBID As String = CStr(CInt(.SelectedItems(0).SubItems(0).Text))
 
                 Dim s_doc_orig_name As String = .SelectedItems(0).SubItems(2).Text
                 Dim s_fnp As String = gd.cls_PDAS_Settings.s_fp_indexed_documents & "\" & s_DBID & ".txt"

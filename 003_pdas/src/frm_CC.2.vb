@@ -372,9 +372,9 @@ Partial Public Class frm_CC
             Case 0
                 ' Tab 0 recounts capacity on every selection.
                 RecountAndDisplayDBCapacityStatus()
-            Case 1
+            Case 3
             Case 2
-            Case 3  'documents
+            Case 1  'documents
                 ' Selecting the documents tab reruns the search from the start each time it is
                 ' shown.
                 gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._FromStart)

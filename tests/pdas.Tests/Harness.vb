@@ -140,3 +140,46 @@ Public Class MsgBoxAnswerer
         tmr.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' Answers the program's modal common dialogs (Mono's CommonDialog form) from a Forms timer, as
+''' MsgBoxAnswerer does message boxes: each open dialog takes the next queued path (a folder
+''' browser as its SelectedPath, then OK; a file dialog in its file-name box, then its Open/Save
+''' button); with none queued it is cancelled.
+''' </summary>
+Public Class DialogAnswerer
+    Inherits Timer
+
+    Private ReadOnly q_paths As New Queue(Of String)
+
+    Public Sub New()
+        Interval = 50
+        Enabled = True
+    End Sub
+
+    Public Sub Answer(ByVal s_path As String)
+        q_paths.Enqueue(s_path)
+    End Sub
+
+    Protected Overrides Sub OnTick(e As EventArgs)
+        Const bf As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name <> "DialogForm" OrElse Not f.Visible Then Continue For
+            Dim dlg As Object = f.GetType.GetField("owner", bf).GetValue(f)
+            If q_paths.Count = 0 Then
+                f.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf dlg Is FolderBrowserDialog Then
+                DirectCast(dlg, FolderBrowserDialog).SelectedPath = q_paths.Dequeue
+                f.DialogResult = DialogResult.OK
+            Else
+                ' The file view goes to the file's folder first: the dialog checks its current folder,
+                ' which it takes from Mono's shared mwf_config (it may be gone).
+                Dim s_fnp As String = q_paths.Dequeue
+                Dim fv As Object = GetType(FileDialog).GetField("mwfFileView", bf).GetValue(dlg)
+                fv.GetType.GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(fv, {Nothing, Path.GetDirectoryName(s_fnp)})
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(dlg), ComboBox).Text = s_fnp
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(dlg), Button).PerformClick()
+            End If
+        Next
+    End Sub
+End Class
