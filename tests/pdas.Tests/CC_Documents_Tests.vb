@@ -116,6 +116,7 @@ Public Class CC_Documents_Tests
         End Using
         CloseForms(s_dir)
     End Sub
+
     <Fact>
     Public Sub Fast_import_over_the_capacity_is_refused_and_OK_opens_the_upgrade()
         Dim s_dir As String = BehindTheCheck()
@@ -136,6 +137,7 @@ Public Class CC_Documents_Tests
         End Using
         CloseForms(s_dir)
     End Sub
+
     <Fact>
     Public Sub Search_on_the_document_tab_by_title_id_and_date_pages_and_Ctrl_A_selects_all()
         Dim s_dir As String = BehindTheCheck()
@@ -179,6 +181,7 @@ Public Class CC_Documents_Tests
         End Using
         CloseForms(s_dir)
     End Sub
+
     <Fact>
     Public Sub Open_export_and_delete_the_selected_and_the_searched_documents()
         Dim s_dir As String = BehindTheCheck()
@@ -213,6 +216,7 @@ Public Class CC_Documents_Tests
         End Using
         CloseForms(s_dir)
     End Sub
+
     <Fact>
     Public Sub Database_export_copies_each_stored_text_under_its_title_and_opens_the_folder()
         Dim s_dir As String = BehindTheCheck()
@@ -237,6 +241,7 @@ Public Class CC_Documents_Tests
         End Using
         CloseForms(s_dir)
     End Sub
+
     <Fact>
     Public Sub Text_extraction_test_shows_the_text_the_engine_and_the_result_code()
         Dim s_dir As String = BehindTheCheck()
