@@ -12,13 +12,15 @@ Public Class cls_PR4_RegInfo
 End Class
 
 ''' <summary>
-''' Hardware fingerprint. The stand-in reads no hardware, so the hash stays empty.
+''' Hardware fingerprint. The stand-in reads no hardware: the hash is the MD5 (hex) of the machine
+''' name and the processor count.
 ''' </summary>
 Public Class cls_HID
     Public s_hw_fingerprint_hash As String = ""
 
     Public Sub _get_hw_fingerprint_method2()
-        s_hw_fingerprint_hash = ""
+        Dim b_hash As Byte() = Security.Cryptography.MD5.Create().ComputeHash(Text.Encoding.UTF8.GetBytes(Environment.MachineName & "/" & Environment.ProcessorCount))
+        s_hw_fingerprint_hash = BitConverter.ToString(b_hash).Replace("-", "")
     End Sub
 End Class
 

@@ -76,12 +76,12 @@ Public Module Harness
 
     ''' <summary>
     ''' Runs one test (full name "Class.Method" with namespace) in a child test host, with
-    ''' ChildRunDir() = s_dir; returns its exit code and its output (stdout and stderr). A run that
-    ''' reached End has exit code 0 and no "Total:" summary.
+    ''' ChildRunDir() = s_dir, from the test dll s_dll (default: this one); returns its exit code and
+    ''' its output (stdout and stderr). A run that reached End has exit code 0 and no "Total:" summary.
     ''' </summary>
-    Public Function ChildRun(ByVal s_test As String, ByVal s_dir As String) As Tuple(Of Integer, String)
+    Public Function ChildRun(ByVal s_test As String, ByVal s_dir As String, Optional ByVal s_dll As String = "") As Tuple(Of Integer, String)
         Dim psi As New ProcessStartInfo("mono")
-        psi.Arguments = """" & Environment.GetCommandLineArgs()(0) & """ """ & GetType(Harness).Assembly.Location &
+        psi.Arguments = """" & Environment.GetCommandLineArgs()(0) & """ """ & If(s_dll = "", GetType(Harness).Assembly.Location, s_dll) &
                         """ -method """ & s_test & """ -noshadow -parallel none"
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
