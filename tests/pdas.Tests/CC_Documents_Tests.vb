@@ -7,18 +7,23 @@ Imports Xunit
 ''' extraction test (J27), each started through its own control.
 ''' </summary>
 Public Class CC_Documents_Tests
+    Implements IDisposable
 
     Private Shared ReadOnly F As pdas.My.MyProject.MyForms = pdas.My.MyProject.Forms
 
     ''' <summary>The control centre freshly shown on the test database, its first status box answered, on the document tab.</summary>
     Private Function ShowCC(ByVal ans As MsgBoxAnswerer) As frm_CC
-        F.frm_CC = Nothing
+        CloseCC()
         Dim n As Integer = ans.Seen.Count
         F.frm_CC.Show()
         PumpUntil(Function() ans.Seen.Count > n, 3000)
         F.frm_CC.tc_ControlPanels.SelectedIndex = 1
         Return F.frm_CC
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseCC()
+    End Sub
 
     ''' <summary>Files under a new folder of s_dir: name, text.</summary>
     Private Function MakeFiles(ByVal s_dir As String, ParamArray sa As String()) As String

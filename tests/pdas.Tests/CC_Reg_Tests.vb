@@ -16,7 +16,7 @@ Public Class CC_Reg_Tests
 
     <Fact>
     Public Sub Subscription_manager_shows_the_registration_over_the_disabled_centre_help_pages_and_fingerprint()
-        Dim s_dir As String = ShowCC(True)
+        Dim s_dir As String = OpenCC(True)
         With cls_PDAS_Settings.cls_RegData
             .s_OrderID = "ORD-7" : .s_UserFN = "Ann" : .s_UserSN = "Lee" : .i_product_id = 3
         End With
@@ -37,7 +37,7 @@ Public Class CC_Reg_Tests
 
     <Fact>
     Public Sub Activation_asks_for_an_order_id_then_shows_the_licence_clients_refusal()
-        ShowCC(True)
+        OpenCC(True)
         TheCC.cb_SubscriptionManager.PerformClick()
         Dim f As frm_Reg = TheReg()
         f.tb_Registration.SelectedIndex = 2
@@ -55,7 +55,7 @@ Public Class CC_Reg_Tests
 
     <Fact>
     Public Sub Upgrade_button_at_10_percent_free_opens_the_activation_tab_and_the_upgrade_page()
-        Dim s_dir As String = ShowCC(True)
+        Dim s_dir As String = OpenCC(True)
         cls_PDAS_Settings.cls_RegData.i_product_id = 1 ' 2000 documents
         Using c As New MySqlConnection(cls_PDAS_Settings.s_DB_connection_string)
             c.Open()

@@ -21,7 +21,7 @@ Public Class CC_Tray_Tests
     Public Sub Tray_child()
         Using ans As New MsgBoxAnswerer
             ' Services stopped: the first poll goes offline, blinks the icon and shows gts(459).
-            ShowCC(False)
+            OpenCC(False)
             Dim f As frm_CC = TheCC()
             Dim l_icons As New List(Of Object) From {f.ni_Main.Icon}
             PumpUntil(Function()
@@ -50,7 +50,7 @@ Public Class CC_Tray_Tests
 
     <Fact>
     Public Sub Tray_menu_starts_the_client_named_in_the_registry_or_says_it_is_missing()
-        Dim s_dir As String = ShowCC(True)
+        Dim s_dir As String = OpenCC(True)
         Dim s_log As String = Path.Combine(s_dir, "stubs.log")
         Dim s_key As String = "HKEY_CURRENT_USER\Software\SkyLine\Plagiarism Detector"
         Using ans As New MsgBoxAnswerer
@@ -80,7 +80,7 @@ Public Class CC_Tray_Tests
 
     <ChildFact>
     Public Sub Silent_child()
-        ShowCC(True)
+        OpenCC(True)
         Assert.True(TheCC.Visible)
         Assert.True(PumpUntil(Function() Not TheCC.Visible, 3000))
     End Sub
@@ -93,7 +93,7 @@ Public Class CC_Tray_Tests
     ''' </summary>
     <Fact>
     Public Sub Do_maximize_from_a_second_start_shows_the_centre_and_is_reset()
-        ShowCC(True)
+        OpenCC(True)
         TheCC.Close()
         SaveSetting("pdas", "settings", "do_maximize", "true")
         Assert.True(PumpUntil(Function() TheCC.Visible, 3000))
@@ -131,7 +131,7 @@ Public MustInherit Class CC_JobTests
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        DropCC()
+        CloseCC()
     End Sub
 End Class
 
@@ -151,29 +151,18 @@ Friend Module CC_TestHelpers
     ''' dropped); with b_online its three services are started first, so the first poll shows no box.
     ''' Returns the settings folder.
     ''' </summary>
-    Friend Function ShowCC(ByVal b_online As Boolean) As String
+    Friend Function OpenCC(ByVal b_online As Boolean) As String
         Dim s_dir As String = BehindTheCheck()
         If b_online Then
             For Each s As String In {cls_PDAS_Settings.s_PDAS_serviceTitle_MySQL, cls_PDAS_Settings.s_PDAS_serviceTitle_Apache, cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore}
                 Call New cls_ServiceManager()._start_service(s)
             Next
         End If
-        DropCC()
+        CloseCC()
         TheCC.Show()
         Pump(700)
         Return s_dir
     End Function
-
-    ''' <summary>
-    ''' Disposes the control centre a test showed, its timers stopped first (they are not among its
-    ''' components, so they would poll on and show boxes in later tests).
-    ''' </summary>
-    Friend Sub DropCC()
-        For Each fi As FieldInfo In GetType(frm_CC).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
-            If fi.FieldType Is GetType(Timer) Then CType(fi.GetValue(TheCC), Timer)?.Stop()
-        Next
-        pdas.My.MyProject.Forms.frm_CC = Nothing
-    End Sub
 
     ''' <summary>Raises a control's event as the user's action would (its own On... method).</summary>
     Friend Sub Raise(ByVal o As Object, ByVal s_on As String, ByVal e As EventArgs)

@@ -18,6 +18,10 @@ Public Module Harness
 
     ''' <summary>Works the message loop until cond is true (returns True) or timeout_ms pass (False).</summary>
     Public Function PumpUntil(ByVal cond As Func(Of Boolean), ByVal timeout_ms As Integer) As Boolean
+        If tmr_StrayBoxes Is Nothing Then
+            tmr_StrayBoxes = New Timer With {.Interval = 1000, .Enabled = True}
+            AddHandler tmr_StrayBoxes.Tick, AddressOf _close_stray_boxes
+        End If
         Dim sw As Stopwatch = Stopwatch.StartNew
         While sw.ElapsedMilliseconds < timeout_ms
             Application.DoEvents()
@@ -26,6 +30,24 @@ Public Module Harness
         End While
         Return cond()
     End Function
+
+    Private tmr_StrayBoxes As Timer
+    Private ReadOnly dic_box_since As New Dictionary(Of Form, Date)
+
+    ''' <summary>
+    ''' A message box that no answerer closed within 15 s (e.g. from a centre a test left polling) is
+    ''' closed with Cancel and reported, so the run goes on instead of waiting for ever.
+    ''' </summary>
+    Private Sub _close_stray_boxes(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            If f.GetType.Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
+            If Not dic_box_since.ContainsKey(f) Then dic_box_since(f) = Now
+            If (Now - dic_box_since(f)).TotalSeconds < 15 Then Continue For
+            Console.WriteLine("stray message box closed: " & f.Text & " | " & CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+            dic_box_since.Remove(f)
+            f.DialogResult = DialogResult.Cancel
+        Next
+    End Sub
 
     ''' <summary>
     ''' A temp folder holding a pdas_settings.xml (the default settings, pointed at the given database
@@ -56,6 +78,13 @@ Public Module Harness
     ''' strings loaded and the log started. Returns the folder.
     ''' </summary>
     Public Function BehindTheCheck() As String
+        ' Forms an earlier test left open (with their timers) would act on this test's state.
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            For Each fi As FieldInfo In f.GetType.GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+                If fi.FieldType Is GetType(Timer) Then CType(fi.GetValue(f), Timer)?.Stop()
+            Next
+            f.Dispose()
+        Next
         Dim s_dir As String = NewSettingsFolder(TestDb.CreateFresh())
         ChDir(s_dir)
         Call New ep_cls_pdas_Settings.cls_pdas_SettingsManager()._GlobalSettings_Read(gd.cls_PDAS_Settings)
@@ -160,20 +189,26 @@ Public Module CC_Harness
             sm._start_service(gd.cls_PDAS_Settings.s_PDAS_serviceTitle_Apache)
             sm._start_service(gd.cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         End If
+        CloseCC()
         Dim f As frm_CC = pdas.My.MyProject.Forms.frm_CC
         f.Visible = True
         PumpUntil(Function() f.tb_MySQL_connections_count.Text <> "??", 5000)
         Return f
     End Function
 
-    ''' <summary>The form's timers are fields, not components: they would tick on after Dispose.</summary>
+    ''' <summary>
+    ''' The form's timers are fields, not components: they would tick on after Dispose. Every centre
+    ''' still open is stopped (code after a test, e.g. an import's end, may have made a new default one).
+    ''' </summary>
     Public Sub CloseCC()
         Dim bf As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
-        Dim f As frm_CC = pdas.My.MyProject.Forms.frm_CC
-        For Each fi As FieldInfo In GetType(frm_CC).GetFields(bf)
-            If fi.FieldType Is GetType(Timer) Then CType(fi.GetValue(f), Timer)?.Stop()
+        For Each f As frm_CC In Application.OpenForms.OfType(Of frm_CC).ToList.Append(pdas.My.MyProject.Forms.frm_CC)
+            For Each fi As FieldInfo In GetType(frm_CC).GetFields(bf)
+                If fi.FieldType Is GetType(Timer) Then CType(fi.GetValue(f), Timer)?.Stop()
+            Next
+            If f IsNot pdas.My.MyProject.Forms.frm_CC Then f.Dispose()
         Next
-        CType(GetType(frm_CC).Assembly.GetType("pdas.mod_tray_icons").GetField("_tmr_Animator", bf).GetValue(Nothing), Timer).Stop()
+        CType(GetType(frm_CC).Assembly.GetType("pdas.mod_tray_icons").GetField("_tmr_Animator", bf).GetValue(Nothing), Timer)?.Stop()
         pdas.My.MyProject.Forms.frm_CC = Nothing
     End Sub
 
