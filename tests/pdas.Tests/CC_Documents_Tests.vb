@@ -228,8 +228,11 @@ Public Class CC_Documents_Tests
         Dim s_out As String = Directory.CreateDirectory(Path.Combine(s_dir, "export")).FullName
         Using ans As New MsgBoxAnswerer With {.Echo = True}, dlg As New DialogAnswerer
             Dim cc As frm_CC = ShowCC(ans)
-            Index("alpha.txt", "beta.txt")
+            Dim i_gamma As Integer = Index("alpha.txt", "beta.txt", "gamma.txt")(2)
             File.WriteAllText(Path.Combine(gd.cls_PDAS_Settings.s_fp_indexed_documents, "notes.txt"), "no row")
+            ' gamma as older storage keeps it: a .7z holding its text (made with 7-Zip; data/gamma.7z).
+            File.Delete(Path.Combine(gd.cls_PDAS_Settings.s_fp_indexed_documents, i_gamma & ".txt"))
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "gamma.7z"), Path.Combine(gd.cls_PDAS_Settings.s_fp_indexed_documents, i_gamma & ".7z"))
             dlg.Answer(Path.Combine(s_dir, "missing"))
             cc.cb_ExportDB_plaintexts.PerformClick()
             With F.frm_DB_export
@@ -238,9 +241,10 @@ Public Class CC_Documents_Tests
                 .tb_export_folder.Text = s_out
                 .cb_Start.PerformClick()
                 Assert.True(PumpUntil(Function() ans.Seen.Last.Item2 = gts(362), 10000))
-                Assert.Equal({"alpha.txt.txt", "beta.txt.txt", "notes.txt.txt"}, Directory.GetFiles(s_out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                Assert.Equal({"alpha.txt.txt", "beta.txt.txt", "gamma.txt", "notes.txt.txt"}, Directory.GetFiles(s_out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
                 Assert.Equal("The text of beta.txt for the store.", File.ReadAllText(Path.Combine(s_out, "beta.txt.txt")))
-                Assert.Equal({gts(359) & " 2", gts(360) & " 1", gts(361) & " 0"}, {.lbl_ctr_success_by_ft.Text, .lbl_ctr_success_by_id_only.Text, .lbl_ctr_export_failures.Text})
+                Assert.Equal("Packed text of gamma.", File.ReadAllText(Path.Combine(s_out, "gamma.txt")))
+                Assert.Equal({gts(359) & " 3", gts(360) & " 1", gts(361) & " 0"}, {.lbl_ctr_success_by_ft.Text, .lbl_ctr_success_by_id_only.Text, .lbl_ctr_export_failures.Text})
             End With
             Assert.True(StubLogHas(s_dir, "explorer " & s_out))
         End Using
