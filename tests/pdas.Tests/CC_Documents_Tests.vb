@@ -67,12 +67,12 @@ Public Class CC_Documents_Tests
 
     ''' <summary>Closes the forms the jobs opened and removes the test folder.</summary>
     Private Sub CloseForms(ByVal s_dir As String)
+        CloseCC()
         With F
             .frm_FastImportWizard = Nothing
             .frm_DB_export = Nothing
             .frm_PEValidator = Nothing
             .frm_Reg = Nothing
-            .frm_CC = Nothing
         End With
         ChDir(Path.GetTempPath)
         Directory.Delete(s_dir, True)
