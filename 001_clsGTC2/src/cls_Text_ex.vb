@@ -604,6 +604,7 @@ Public Class cls_Text_ex
         Dim sb As New System.Text.StringBuilder
         Dim U As Integer = s.sa_words.GetUpperBound(0)
         Dim li_temp As New List(Of String)
+        Dim li_offsets As New List(Of Integer)
         Dim l As Integer
         For i = 0 To U
             Dim s_temp As String = s.sa_words(i)
@@ -617,6 +618,7 @@ Public Class cls_Text_ex
             Next
             If sb.Length <> 0 Then
                 li_temp.Add(sb.ToString.ToLower)
+                li_offsets.Add(s.ia_words_offsets(i))
             End If
             sb.Remove(0, sb.Length)
         Next
@@ -627,6 +629,7 @@ Public Class cls_Text_ex
             s.sa_words(l) = s_word_temp.Trim
             l += 1
         Next
+        s.ia_words_offsets = li_offsets.ToArray
     End Sub
 
     '"pbs_add_text_to_global_index()"

@@ -32,7 +32,9 @@ Friend Module mod_rect_merger
                 '                     result:         []
             Case en_rect_merge.inner_merge
                 r3.X = (r2.X + r2.Width)
+                r3.Y = r1.Y
                 r3.Width = (r1.X + r1.Width) - r3.X
+                r3.Height = r1.Height
                 r1.Width = (r2.X - r1.X)
         End Select
 

@@ -68,6 +68,17 @@ Public Class GeometryTests
     End Sub
 
     <Fact>
+    Public Sub Unreferenced_Cluster_Around_A_Referenced_One_Splits_On_Its_Row()
+        Dim c = _cluster(New Rectangle(100, 7, 150, 1))
+        Dim c_ref = _cluster(New Rectangle(150, 7, 50, 1))
+        c_ref.b_IsReferenced = True
+        Dim lst As New List(Of cls_Cluster2) From {c, c_ref}
+        c._merge_via_roles(c_ref, lst)
+        Assert.Equal(New Rectangle(100, 7, 50, 1), c._rect)
+        Assert.Equal(New Rectangle(200, 7, 50, 1), lst(2)._rect)
+    End Sub
+
+    <Fact>
     Public Sub Clusters_Sort_By_Area_Largest_First()
         Dim a = _cluster(New Rectangle(0, 0, 50000, 50000))
         Dim b = _cluster(New Rectangle(0, 0, 60000, 40000))

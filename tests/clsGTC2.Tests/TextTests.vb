@@ -29,6 +29,20 @@ Public Class TextTests
     End Sub
 
     <Fact>
+    Public Sub Fingerprints_After_A_Word_Of_Punctuation_Only_Point_At_Their_First_Word()
+        Dim s_Text = "alpha beta , gamma delta epsilon zeta eta theta."
+        Dim gs As New cls_GlobalSpace
+        gs.cls_Parameters.b_PreprocessWords_RemovePunctuationSigns = True
+        Dim t As New cls_Text_ex
+        t._load_text(s_Text, gs, True)
+        Assert.Equal(8, t.lst_Sentences(0).sa_words.Length)
+        For Each fp In t.dic_FPs.Values
+            Dim s_word = t.lst_Sentences(fp.i_Sentence_ptr).sa_words(fp.i_start_word_idx)
+            Assert.StartsWith(s_word, s_Text.Substring(fp.i_FP_offset))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Fingerprints_Are_Stored_With_Their_Words_Sorted()
         Dim t = _load("the quick brown fox jumps over the lazy dog.")
         For Each fp In t.dic_FPs.Values
