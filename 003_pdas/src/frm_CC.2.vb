@@ -15,6 +15,7 @@ Partial Public Class frm_CC
         ' maintenance mode
         s_sql = "SELECT s_value FROM _variables WHERE s_name = 'b_maint_mode'"
         s_tmp = cls_DBM.cls_MySQL_mgmt.sql_ExecuteScalar(s_sql).ToString
+        Dim img_old As System.Drawing.Image = pb_pdas_maintanance_mode_logo.Image
         ' Compares against the exact string "true", the value chk_maintenance_mode_CheckedChanged
         ' stores; any other value reads as off.
         If s_tmp = "true" Then
@@ -27,6 +28,7 @@ Partial Public Class frm_CC
             chk_maintenance_mode.Checked = False
             pb_pdas_maintanance_mode_logo.Image = System.Drawing.Image.FromFile(Application.StartupPath & "\settings\uni_images\maintenance_mode_off.png")
         End If
+        If img_old IsNot Nothing Then img_old.Dispose()
     End Sub
 
     Private Sub _check_pdas_queue_for_changes()

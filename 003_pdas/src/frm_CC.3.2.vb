@@ -25,9 +25,9 @@ Partial Public Class frm_CC
 
     Private Sub frm_CC_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
-            ' Closing the window only hides it, unless b_KillAll is set. This keeps the process
-            ' and its timers running.
-            If b_KillAll = False Then
+            ' Closing the window only hides it, unless b_KillAll is set or Windows is ending the
+            ' session. This keeps the process and its timers running.
+            If b_KillAll = False AndAlso e.CloseReason <> CloseReason.WindowsShutDown Then
                 Me.Hide()
                 e.Cancel = True
             End If
@@ -77,8 +77,8 @@ Partial Public Class frm_CC
         Try
 
             l(gts(10))
-            ' The path depends on the current directory, not the executable folder, so launching
-            ' from elsewhere takes the missing-config branch.
+            ' The path depends on the current directory, which the splash has moved to the
+            ' executable folder if it held no settings.
             Dim s_config_path As String = CurDir() & "\" & "pdas_settings.xml"
             'get the actual location of the config file
             s_config_path = CurDir() & "\" & "pdas_settings.xml"
@@ -167,7 +167,7 @@ Partial Public Class frm_CC
 
                 ' Aligns the registration window's right edge with the right edge of the primary
                 ' screen's working area.
-                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
 
                 frm_Reg.tb_Registration.SelectedIndex = 2
                 Dim surl As String = ""

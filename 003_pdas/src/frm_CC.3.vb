@@ -206,7 +206,7 @@ Partial Public Class frm_CC
         Process.Start(s_url, "")
         ' The registration window is moved to the right edge of the primary screen's working area
         ' and shown on its third tab (index 2).
-        frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+        frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
         frm_Reg.tb_Registration.SelectedIndex = 2
     End Sub
 

@@ -46,6 +46,7 @@ Partial Public Class frm_CC
         Dim s_maint_mode_status As String = ""
         str_sql = "SELECT s_value FROM _variables WHERE s_name = 'b_maint_mode'"
         s_maint_mode_status = cls_DBM.cls_MySQL_mgmt.sql_ExecuteScalar(str_sql).ToString
+        Dim img_old As Image = Me.pb_pdas_maintanance_mode_logo.Image
         ' The comparison is exact and case-sensitive; any value other than lowercase "true" counts
         ' as off. The CheckedChanged handler writes the same lowercase values.
         If s_maint_mode_status = "true" Then
@@ -61,6 +62,7 @@ Partial Public Class frm_CC
             Me.pb_pdas_maintanance_mode_logo.Image = _
                 Image.FromFile(Application.StartupPath & "\settings\uni_images\maintenance_mode_off.png")
         End If
+        If img_old IsNot Nothing Then img_old.Dispose()
     End Sub
 
     'DEV

@@ -208,9 +208,9 @@ Partial Public Class frm_CC
 
         System.Diagnostics.Process.Start(s_url, "")
 
-        ' Aligns the form to the right edge of the primary working area, e.g. an area width of
+        ' Aligns the form to the right edge of the primary working area, e.g. an area ending at
         ' 1920 and a form width of 400 give Left 1520.
-        frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+        frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
         frm_Reg.tb_Registration.SelectedIndex = 2
     End Sub
 

@@ -43,7 +43,7 @@ Partial Public Class frm_CC
     ''' </summary>
     Private Sub frm_CC_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If Not b_KillAll Then
+            If Not b_KillAll AndAlso e.CloseReason <> CloseReason.WindowsShutDown Then
                 Me.Hide()
                 e.Cancel = True
             End If
@@ -92,9 +92,9 @@ Partial Public Class frm_CC
         Try
             l(gts(10))
 
-            ' CurDir is the working directory, not always the program folder. If the file is
-            ' missing the sub returns here, so no timer starts and no limits or combo values are
-            ' loaded.
+            ' The splash has moved to the program folder if the working folder held no settings.
+            ' If the file is missing the sub returns here, so no timer starts and no limits or
+            ' combo values are loaded.
             Dim s_main_config_file As String = CurDir() + "\pdas_settings.xml"
             l("main config: " + s_main_config_file)
 
@@ -186,7 +186,7 @@ Partial Public Class frm_CC
                 ' Lets the registration form finish showing before it is moved to the right edge
                 ' of the primary screen's working area.
                 Application.DoEvents()
-                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
                 frm_Reg.tb_Registration.SelectedIndex = 2
 
 

@@ -37,6 +37,7 @@ Public Class frm_ProcessIndicatior
 
     Public Sub _Activate(Optional ByVal s_operation_title As String = "")
         b_IsActive = True
+        tmr_Deactivator.Enabled = False
         lbl_operation_info.Text = s_operation_title
         Me.Show()
         ' Refresh paints the new title at once, even if the caller keeps the UI thread busy right
@@ -46,8 +47,7 @@ Public Class frm_ProcessIndicatior
 
     Public Sub _Deactivate()
         b_IsActive = False
-        ' Hiding waits for one tick of about a second; a later _Activate does not stop a pending
-        ' tick.
+        ' Hiding waits for one tick of about a second; a later _Activate stops a pending tick.
         tmr_Deactivator.Enabled = True
     End Sub
 

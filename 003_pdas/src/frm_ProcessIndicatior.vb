@@ -18,6 +18,7 @@ Public Class frm_ProcessIndicatior
     End Sub
     Public Sub _Activate(Optional ByVal s_operation_title As String = "")
         b_IsActive = True
+        tmr_Deactivator.Enabled = False
         lbl_operation_info.Text = s_operation_title
         Me.Show()
         ' Paints now, before the caller's work occupies the UI thread.

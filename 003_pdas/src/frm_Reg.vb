@@ -229,7 +229,7 @@ Public Class frm_Reg
         Try
             ' Moves the dialog so its right edge meets the right edge of the primary screen's
             ' working area. Top is unchanged.
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             Dim s As String = gts(305)
             Process.Start(s, "")
         Catch ex As Exception
@@ -261,7 +261,7 @@ Public Class frm_Reg
             End If
             s = s & "?current_subscription=" & gd.cls_PDAS_Settings.cls_RegData.i_product_id
             Process.Start(s, "")
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             ' After opening the page, the activation tab is shown so the order id can be entered.
             tb_Registration.SelectedIndex = 2
         Catch ex As Exception
@@ -274,7 +274,7 @@ Public Class frm_Reg
     ''' </summary>
     Private Sub lbl_support_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lbl_support.LinkClicked
         Try
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
 
             Dim s As String = gts(305)
             Process.Start(s, "")
@@ -291,7 +291,7 @@ Public Class frm_Reg
 
     Private Sub cb_OnlineHelp2_Click(sender As System.Object, e As System.EventArgs) Handles cb_OnlineHelp2.Click
         Try
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             Dim s As String = gts(305)
             Process.Start(s, "")
         Catch ex As Exception

@@ -30,6 +30,9 @@ Public Class frm_Splash
 
     Private Sub FirstInit()
         Try
+            ' Started from another folder (autostart, a shortcut with no start folder), the program
+            ' works from its own folder, which holds its settings.
+            If Not IO.File.Exists(IO.Path.Combine(CurDir(), "pdas_settings.xml")) Then ChDir(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location))
 
             ' Now based on Splash forms initializing first, we could add settings code in here.
             Dim set_manager As New ep_cls_pdas_Settings.cls_pdas_SettingsManager()
@@ -111,8 +114,12 @@ Public Class frm_Splash
             Dim nameWithOutExt = Path.GetFileNameWithoutExtension(modname)
 
             For Each p As Process In Process.GetProcessesByName(nameWithOutExt)
-                ' Ignore processes started from another file
-                If Not p.MainModule.FileName.ToLower = processThis.MainModule.FileName.ToLower Then Continue For
+                ' Ignore processes started from another file, and those whose module cannot be read
+                Try
+                    If Not p.MainModule.FileName.ToLower = processThis.MainModule.FileName.ToLower Then Continue For
+                Catch ex As Exception
+                    Continue For
+                End Try
                 ' Ignore the current process
                 If p.Id = processThis.Id Then Continue For
                 ' If the process is already running then return true
@@ -121,7 +128,7 @@ Public Class frm_Splash
         Catch ee As Exception
 
         End Try
-        ' Any exception while reading the process list is treated as no previous instance.
+        ' Any other exception while reading the process list is treated as no previous instance.
         Return False
     End Function
 

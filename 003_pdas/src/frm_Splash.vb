@@ -24,6 +24,9 @@ Public Class frm_Splash
 
     Private Sub FirstInit()
         Try
+            ' Started from another folder (autostart, a shortcut with no start folder), the program
+            ' works from its own folder, which holds its settings.
+            If Not IO.File.Exists(IO.Path.Combine(CurDir(), "pdas_settings.xml")) Then ChDir(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location))
             Dim _cls_pdas_SettingsManager As New ep_cls_pdas_Settings.cls_pdas_SettingsManager
             _cls_pdas_SettingsManager._GlobalSettings_Read(cls_PDAS_Settings)
             SetLocatizarion(0)
@@ -86,12 +89,16 @@ Public Class frm_Splash
             For Each p As Process In Process.GetProcessesByName(procname)
                 ' Full paths are compared ignoring case, so a same-named program from another
                 ' folder is not treated as a duplicate.
-                If p.MainModule.FileName.ToLower = proc.MainModule.FileName.ToLower Then
-                    If p.Id <> proc.Id Then
-                        b_dupeflag = True
-                        Exit For
+                ' A process whose module cannot be read (another user, another bitness) is skipped.
+                Try
+                    If p.MainModule.FileName.ToLower = proc.MainModule.FileName.ToLower Then
+                        If p.Id <> proc.Id Then
+                            b_dupeflag = True
+                            Exit For
+                        End If
                     End If
-                End If
+                Catch ex As Exception
+                End Try
             Next
         Catch ex As Exception
         End Try

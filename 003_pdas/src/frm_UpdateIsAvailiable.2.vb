@@ -17,7 +17,7 @@ Public Class frm_UpdateIsAvailiable
     Private Sub cb_GotoUpdatePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_GotoUpdatePage.Click
         ' Right-aligns the dialog on the primary screen's working area: 1920 wide minus a 490-wide
         ' form gives Left 1430.
-        Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+        Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
 
         b_KillAll = True
 
@@ -59,7 +59,7 @@ Public Class frm_UpdateIsAvailiable
 
     Private Sub lbl_WhatsNew_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lbl_WhatsNew.LinkClicked
         Try
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             Process.Start(gts(499), "")
         Catch ex As Exception
             lex(ex)

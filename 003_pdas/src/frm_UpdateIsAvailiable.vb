@@ -21,7 +21,7 @@ Public Class frm_UpdateIsAvailiable
 
     Private Sub cb_GotoUpdatePage_Click(sender As Object, e As EventArgs) Handles cb_GotoUpdatePage.Click
 
-        Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width 'KeepAlive for another 2 seconds
+        Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width 'KeepAlive for another 2 seconds
         b_KillAll = True
         ' Makes FormClosing skip KillAll; the timer tick ends the program instead.
         b_UpdateSelected = True
@@ -59,7 +59,7 @@ Public Class frm_UpdateIsAvailiable
     Private Sub lbl_WhatsNew_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lbl_WhatsNew.LinkClicked
         Try
             ' Sets no flag or timer, so the form stays open.
-            Me.Left = Screen.PrimaryScreen.WorkingArea.Width - Me.Width
+            Me.Left = Screen.PrimaryScreen.WorkingArea.Right - Me.Width
             System.Diagnostics.Process.Start(gts(499), "")
         Catch ex As Exception
             lex(ex)

@@ -107,7 +107,9 @@ Module gd
         Try
             Dim ke_Key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\ExampleSoft\Plagiarism Detector", False)
             If (ke_Key IsNot Nothing) Then
-                Return ke_Key.GetValue(s_name, "")
+                Using ke_Key
+                    Return ke_Key.GetValue(s_name, "")
+                End Using
             End If
 
             Throw New Exception("Unable to read: " & s_name & " from registry!")

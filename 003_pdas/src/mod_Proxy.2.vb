@@ -71,7 +71,7 @@ Module mod_Proxy
     Public Sub ReadProxyConfig()
         Try
             Dim key As RegistryKey
-            key = Registry.CurrentUser.OpenSubKey("Software\SkyLine\Plagiarism Detector", True)
+            key = Registry.CurrentUser.OpenSubKey("Software\SkyLine\Plagiarism Detector", False)
 
             s_vProxyIP = key.GetValue("proxy_ip")
 
@@ -89,6 +89,7 @@ Module mod_Proxy
             Dim s_use_proxy As String
             s_use_proxy_credentials = key.GetValue("use_proxy_credentials")
             s_use_proxy = key.GetValue("use_proxy")
+            key.Close()
 
             ' Only the exact lowercase string "true" turns this on; a missing value counts as off.
             If s_use_proxy = "true" Then

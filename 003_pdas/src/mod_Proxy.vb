@@ -55,7 +55,7 @@ Module mod_Proxy
         Try
             ' A missing key gives Nothing and the empty catch keeps all earlier values. A failure
             ' midway keeps the fields already read.
-            Dim o_reg = Registry.CurrentUser.OpenSubKey("Software\SkyLine\Plagiarism Detector", True)
+            Dim o_reg = Registry.CurrentUser.OpenSubKey("Software\SkyLine\Plagiarism Detector", False)
             s_vProxyIP = CStr(o_reg.GetValue("proxy_ip"))
 
             Dim s_port As String = CStr(o_reg.GetValue("proxy_port"))
@@ -66,6 +66,7 @@ Module mod_Proxy
             s_vProxyPassword = CStr(o_reg.GetValue("proxy_password"))
             Dim s_use_proxy_credentials As String = CStr(o_reg.GetValue("use_proxy_credentials"))
             Dim s_proxy_enabled As String = CStr(o_reg.GetValue("use_proxy"))
+            o_reg.Close()
 
             ' Only the exact lowercase "true" turns the flag on; "True" or "1" turn it off.
             If s_proxy_enabled = "true" Then : b_IsUsingProxy = True

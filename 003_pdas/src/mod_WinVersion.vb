@@ -67,8 +67,8 @@ Module mod_WinVersion
     End Function
 
     ''' <summary>
-    ''' Returns a short name from Environment.OSVersion, or "" when unmatched. Any 6.x other than
-    ''' 6.0 yields "7"; major versions above 6 yield "".
+    ''' Returns a short name from Environment.OSVersion, or "" when unmatched. 6.1 yields "7", 6.2
+    ''' "8", any later 6.x "8.1"; major versions above 6 yield "".
     ''' </summary>
     Public Function getOSInfo_alt() As String
         '  Get OS version and platform information from a Version object
@@ -86,7 +86,7 @@ Module mod_WinVersion
                 Case 0
                     getOSInfo_alt = "95"
                 Case 10
-                    If osVersion.Revision.ToString() = "2222A" Then
+                    If osVersion.Build = 2222 Then
                         getOSInfo_alt = "98SE"
                     Else
                         getOSInfo_alt = "98"
@@ -112,8 +112,12 @@ Module mod_WinVersion
                 Case 6
                     If osVersion.Minor = 0 Then
                         getOSInfo_alt = "Vista"
-                    Else
+                    ElseIf osVersion.Minor = 1 Then
                         getOSInfo_alt = "7"
+                    ElseIf osVersion.Minor = 2 Then
+                        getOSInfo_alt = "8"
+                    Else
+                        getOSInfo_alt = "8.1"
                     End If
             End Select
         End If

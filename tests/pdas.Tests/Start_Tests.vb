@@ -21,6 +21,23 @@ Public Class Start_Tests
         Directory.Delete(s_dir, True)
     End Sub
 
+    ''' <summary>Started from a folder with no settings (autostart), the splash reads those beside the program.</summary>
+    <Fact>
+    Public Sub Start_from_another_folder_reads_the_settings_beside_the_program()
+        Dim s_dir As String = Path.Combine(Path.GetTempPath(), "pdas_elsewhere_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(s_dir)
+        ChDir(s_dir)
+        gd.cls_PDAS_Settings.s_DB_connection_string = ""
+        ' Stopped before the loader's first tick, so the licence check is not reached.
+        Using f As New frm_Splash
+            f.Show()
+            f.tmr_Loader.Enabled = False
+        End Using
+        Assert.Equal(Path.GetDirectoryName(GetType(frm_Splash).Assembly.Location), CurDir())
+        Assert.Contains("database=pdas", gd.cls_PDAS_Settings.s_DB_connection_string)
+        Directory.Delete(s_dir, True)
+    End Sub
+
     ''' <summary>The child run: the splash as My.Application shows it; OK on the refusal must End.</summary>
     <ChildFact>
     Public Sub Real_splash_until_End()
