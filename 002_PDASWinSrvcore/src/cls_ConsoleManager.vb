@@ -8,7 +8,7 @@ Public Class cls_ConsoleManager
         Try
 
             Dim s_Output As String = ""
-            Dim oMyProcess As New Process
+            Using oMyProcess As New Process
             With oMyProcess
                 ' Must be False, or the output streams cannot be redirected.
                 .StartInfo.UseShellExecute = False
@@ -18,9 +18,12 @@ Public Class cls_ConsoleManager
                 .StartInfo.Arguments = s_Arguments
                 .StartInfo.CreateNoWindow = True 'does not create the console window
                 .Start()
+                ' Standard error is drained on its own, so a tool that fills it cannot block.
+                .BeginErrorReadLine()
 
                 s_Output = .StandardOutput.ReadToEnd()
             End With
+            End Using
 
             Return s_Output
         Catch ex As Exception

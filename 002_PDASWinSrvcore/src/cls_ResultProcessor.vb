@@ -17,10 +17,11 @@ Public Class cls_ResultProcessor
     Private lst_Found_PDs_Sorted As New List(Of cls_PlagDesc)
 
     ''' <summary>
-    ''' lst_Found_PDs is never cleared, so records pile up across calls on the same instance.
+    ''' lst_Found_PDs is cleared first, so each call writes only this document's records.
     ''' </summary>
     Public Sub ProcessResult(cls_DSR As cls_DocSearchResults, cls_iCurSDoc As cls_Document)
         Dim oDSRList As cls_DocSearchResults = cls_DSR
+        lst_Found_PDs.Clear()
         LoadFoundPDs(cls_DSR)
         ' This shares the same list; no sorting takes place.
         lst_Found_PDs_Sorted = lst_Found_PDs
@@ -90,11 +91,12 @@ Public Class cls_ResultProcessor
     Private Sub AccumulateDSR(ByRef cls_NewDSR As cls_DocSearchResults, cls_iCurSDoc As cls_Document)
         If cls_NewDSR.lst_SuspectedDocs Is Nothing Then Exit Sub
         ' For example, the title report.txt gives report.bin in the XML results folder.
-        Dim s_fnp As String = Replace(gd.cls_PDAS_Settings.s_fp_xml_results & "\" & cls_iCurSDoc.s_Title, "txt", "bin")
+        Dim s_fnp As String = gd.cls_PDAS_Settings.s_fp_xml_results & "\" & IO.Path.ChangeExtension(cls_iCurSDoc.s_Title, "bin")
         If fs_FileExists(s_fnp, False) = False Then Exit Sub
         Dim cls_DSR_old As New cls_DocSearchResults
         Dim ocls_Serializer As New cls_Serializer
         cls_DSR_old = ocls_Serializer._de_serialize_from_file(s_fnp)
+        If cls_DSR_old Is Nothing Then Exit Sub
         Dim l_cnt_old As Integer = cls_DSR_old.lst_SuspectedDocs.Count
         Dim l_cnt_new As Integer = cls_NewDSR.lst_SuspectedDocs.Count
         Dim l_old_i As Integer = 0
@@ -109,7 +111,7 @@ Public Class cls_ResultProcessor
     Private Sub SaveSerialized_DSR(cls_DocSearchResult As cls_DocSearchResults, cls_iCurSDoc As cls_Document)
         If cls_DocSearchResult.lst_SuspectedDocs Is Nothing Then Exit Sub
         ' This is a different settings directory from the one AccumulateDSR reads.
-        Dim s_fnp As String = Replace(gd.cls_PDAS_Settings.s_ResultsBinaryExportDirectory & "\" & cls_iCurSDoc.s_Title, "txt", "bin")
+        Dim s_fnp As String = gd.cls_PDAS_Settings.s_ResultsBinaryExportDirectory & "\" & IO.Path.ChangeExtension(cls_iCurSDoc.s_Title, "bin")
         Dim ocls_Serializer As New cls_Serializer
         ocls_Serializer._serialize_to_file(cls_DocSearchResult, s_fnp)
 

@@ -13,11 +13,12 @@ Public Class cls_Serializer
             SyncLock Me
                 If cls_Class Is Nothing Then Exit Sub
 
-                Dim fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.Write)
+                Using fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.Write)
                 Dim fm_formatter As New BinaryFormatter
                 fm_formatter.Serialize(fs_Stream, cls_Class)
                 fs_Stream.Flush()
                 fs_Stream.Close()
+                End Using
             End SyncLock
         Catch ex As Exception
             lex(ex, "")
@@ -31,12 +32,13 @@ Public Class cls_Serializer
     Public Function _de_serialize_from_file(s_fnp As String) As Object
         Try
             SyncLock Me
-                Dim fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.ReadWrite)
+                Using fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.ReadWrite)
                 Dim oa_Obj As New Object
                 Dim fm_formatter As New BinaryFormatter
                 oa_Obj = fm_formatter.Deserialize(fs_Stream)
                 fs_Stream.Close()
                 Return oa_Obj
+                End Using
             End SyncLock
         Catch ex As Exception
             lex(ex, "")

@@ -13,7 +13,7 @@ Public Class cls_UDP_Beacon
     Sub _Broadcast(s_Message As String)
 
         Try
-            Dim udpSocket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
+            Using udpSocket As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
             udpSocket.EnableBroadcast = True
             Dim broadcast As IPAddress = IPAddress.Parse(cls_PDAS_Settings.s_UDPBroadCastAddress)
 
@@ -23,6 +23,7 @@ Public Class cls_UDP_Beacon
 
             '// 3) send the message
             udpSocket.SendTo(sendbuf, ep)
+            End Using
         Catch ex As Exception
         End Try
 

@@ -198,6 +198,41 @@ Public Class CoreServiceTests
             _start_core(b_beacon:=True)
             Dim ep As New IPEndPoint(IPAddress.Any, 0)
             Assert.Equal("pdas server:4242", Text.Encoding.ASCII.GetString(udp.Receive(ep)))
+            ' each tick's socket is closed after its send: eight more ticks open no handles
+            Dim i_fds As Integer = Directory.GetFileSystemEntries("/proc/self/fd").Length
+            For i As Integer = 1 To 8 : udp.Receive(ep) : Next
+            Assert.InRange(Directory.GetFileSystemEntries("/proc/self/fd").Length - i_fds, -8, 3)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Result_processor_used_for_two_searches_writes_each_its_own_records()
+        _start_core()
+        Dim rp As New cls_ResultProcessor
+        For i_id As Integer = 1 To 2
+            Dim dsr As New cls_pdas_Searcher2.cls_DocSearchResults
+            dsr.lst_SuspectedDocs.Add(New cls_pdas_Searcher2.cls_SuspectedDoc With {.l_doc_id = i_id})
+            dsr.lst_SuspectedDocs(0).lst_FPSections.Add(New cls_pdas_Searcher2.cls_PSection With {.i_od_Offset = 10 * i_id, .i_od_Length = 5})
+            rp.ProcessResult(dsr, New cls_pdas_shared.cls_Document With {.i_id_main_queue = i_id})
+        Next
+        Dim fe As XElement = XDocument.Load(Path.Combine(s_dir, "data", "_xml_results", "2.xml")).Root.Elements("feature").Single()
+        Assert.Equal("20", fe.Attribute("this_offset").Value)
+    End Sub
+
+    <Fact>
+    Public Sub Tool_writing_much_to_its_error_stream_still_returns_its_output()
+        Dim t As Task(Of String) = Task.Run(Function() New cls_ConsoleManager().ExecuteAndReadOutput_Async("sh", "-c ""head -c 200000 /dev/zero >&2; echo done"""))
+        Assert.True(t.Wait(20000), "the read of the output never ended")
+        Assert.Equal("done", t.Result.Trim())
+    End Sub
+
+    <Fact>
+    Public Sub Empty_file_deserializes_to_nothing_and_is_left_unlocked()
+        Directory.CreateDirectory(s_dir)
+        Dim s_fnp As String = Path.Combine(s_dir, "empty.bin")
+        File.WriteAllText(s_fnp, "")
+        Assert.Null(New cls_Serializer()._de_serialize_from_file(s_fnp))
+        Using New FileStream(s_fnp, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
         End Using
     End Sub
 
