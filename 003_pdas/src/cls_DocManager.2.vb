@@ -178,6 +178,11 @@ Public Class cls_DocManager
         If b_ManualAbortFastImport = True Then
             frm_FastImportWizard._set_fi_status(gts(334) & s_fnp)
             MsgBox(gts(387), MsgBoxStyle.OkOnly, gts(99))
+        ElseIf e.Error IsNot Nothing Then
+            ' The indexing work threw (e.g. no DB connection), so the import did not finish.
+            lex(e.Error)
+            frm_FastImportWizard._set_fi_status(gts(334) & s_fnp)
+            MsgBox(gts(387) & vbCrLf & e.Error.Message, MsgBoxStyle.Critical, gts(101))
         Else
             'check capacity
             Dim cap As Integer = gd.cls_DBM._getSourcesCount
@@ -290,10 +295,9 @@ Public Class cls_DocManager
 
                 End If
                 If .rb_ByDate.Checked Then
-                    ' Both bounds are midnight, so from the To day only its first instant is
-                    ' inside the range.
+                    ' The range runs from the start of the From day to the end of the To day.
                     Dim s_date_from As String = Format(.dp_from.Value, "yyyy-M-dd") & " 00:00:00"
-                    Dim s_date_to As String = Format(.dp_to.Value, "yyyy-M-dd") & " 00:00:00"
+                    Dim s_date_to As String = Format(.dp_to.Value, "yyyy-M-dd") & " 23:59:59"
                     sql = "SELECT * FROM _documents_indexed WHERE d_dt_queued >= '" & s_date_from & "' AND d_dt_queued <= '" & s_date_to & "' "
                 End If
                 If .rb_ByID.Checked Then
@@ -303,9 +307,9 @@ Public Class cls_DocManager
                 ' This is stored without LIMIT, because DeleteSearched reuses it to find every
                 ' matching row.
                 s_search_sql_part = sql
-                ' Counts the whole table, not the filtered result. Both the result text and the
-                ' Next button use this number.
-                Dim i_SourcesCount As Integer = gd.cls_DBM.cls_MySQL_searcher.sql_ExecuteScalar("SELECT COUNT(*) FROM _documents_indexed")
+                ' Counts the rows matching the search. Both the result text and the Next button
+                ' use this number.
+                Dim i_SourcesCount As Integer = gd.cls_DBM.cls_MySQL_searcher.sql_ExecuteScalar("SELECT COUNT(*) FROM (" & sql & ") AS t")
 
 
                 Select Case pen_SearchNext
@@ -369,8 +373,8 @@ NoRecordsFound:
     ''' </summary>
     Public Shadows Function sql_GetSourceDocs(sql As String, ByRef lst_Docs As List(Of cls_Document)) As Boolean
 
+        Dim myReader As MySqlDataReader = Nothing
         Try
-            Dim myReader As MySqlDataReader
             Dim cmd As New MySqlCommand(sql)
             Dim doc_title As String = ""
             Dim counter As Integer = 0
@@ -380,7 +384,7 @@ NoRecordsFound:
             lst_Docs.Clear()
 
             ' This uses the shared searcher connection, which allows one open reader at a time;
-            ' the reader is closed after the loop.
+            ' the reader is closed after the loop, and in Finally when a row fails to read.
             cmd.Connection = gd.cls_DBM.cls_MySQL_searcher.obj_MySqlConnection
             myReader = cmd.ExecuteReader()
 
@@ -415,6 +419,8 @@ NoRecordsFound:
 
         Catch MysqlEx As MySqlException
         Catch ex As Exception
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
         End Try
     End Function
 

@@ -196,6 +196,11 @@ Public Class cls_DocManager
         If b_ManualAbortFastImport Then
             frm_FastImportWizard._set_fi_status(gts(334) & s_log_fnp)
             MsgBox(gts(387), MsgBoxStyle.OkOnly, gts(99))
+        ElseIf e.Error IsNot Nothing Then
+            ' The folder load threw (e.g. no DB connection): the import ended without finishing.
+            lex(e.Error)
+            frm_FastImportWizard._set_fi_status(gts(334) & s_log_fnp)
+            MsgBox(gts(387) & vbCrLf & e.Error.Message, MsgBoxStyle.Critical, gts(101))
         Else
             Dim i_docs_count As Integer = gd.cls_DBM._getSourcesCount
 
@@ -341,10 +346,9 @@ Public Class cls_DocManager
                 End If
 
                 If .rb_ByDate.Checked Then
-                    ' Both bounds are at 00:00:00, so rows queued later on the to-date fall
-                    ' outside the range.
+                    ' The range runs from the start of the from-date to the end of the to-date.
                     Dim s_from As String = Format(.dp_from.Value, "yyyy-M-dd") & " 00:00:00"
-                    Dim s_to As String = Format(.dp_to.Value, "yyyy-M-dd") & " 00:00:00"
+                    Dim s_to As String = Format(.dp_to.Value, "yyyy-M-dd") & " 23:59:59"
 
                     s_sql = "SELECT * FROM _documents_indexed WHERE d_dt_queued >= '" & s_from & "' AND d_dt_queued <= '" & s_to & "' "
 
@@ -358,9 +362,9 @@ Public Class cls_DocManager
                 ' text.
                 s_search_sql_part = s_sql   'save this thing because there are occasions when we need search result for other stuff (like deleting ALL)
 
-                ' This counts every row in _documents_indexed, not the rows matching the search.
-                ' The result text and the Next button use this count.
-                Dim l_RowCount As Integer = gd.cls_DBM.cls_MySQL_searcher.sql_ExecuteScalar(("SELECT COUNT(*) FROM _documents_indexed"))
+                ' This counts the rows matching the search. The result text and the Next button
+                ' use this count.
+                Dim l_RowCount As Integer = gd.cls_DBM.cls_MySQL_searcher.sql_ExecuteScalar(("SELECT COUNT(*) FROM (" & s_sql & ") AS t"))
 
                 Select Case pen_SearchNext
                     Case SearchDirection._FromStart
@@ -434,6 +438,7 @@ l1:
 
 
     Function sql_GetSourceDocs(ByVal sql As String, ByRef lst_Docs As List(Of cls_Document)) As Boolean
+        Dim dr As MySqlDataReader = Nothing
         Try
 
             Dim cmd As New MySqlCommand(sql)
@@ -445,7 +450,7 @@ l1:
             lst_Docs.Clear()
             cmd.Connection = gd.cls_DBM.cls_MySQL_searcher.obj_MySqlConnection
 
-            Dim dr As MySqlDataReader = cmd.ExecuteReader()
+            dr = cmd.ExecuteReader()
             Do While dr.Read()
 
                 ' Columns are read by position from SELECT *, so this depends on the column order
@@ -479,6 +484,9 @@ l1:
 
         Catch ex As Exception
 
+        Finally
+            ' A row that fails to read must not leave the reader open on the shared connection.
+            If dr IsNot Nothing Then dr.Close()
         End Try
     End Function
 
@@ -519,7 +527,7 @@ l1:
                 End If
 
                 ' CInt throws on a non-numeric cell. The Catch below logs that error.
-                Dim s_DocID As String = CInt(.SelectedItems(0).SubItems(1).Text)
+                Dim s_DocID As String = CInt(.SelectedItems(0).SubItems(0).Text)
                 Dim s_fnp_existing As String = gd.cls_PDAS_Settings.s_fp_indexed_documents & "\" & s_DocID & ".txt"
                 Dim s_fnp_existing_original_filetitle As String = .SelectedItems(0).SubItems(2).Text
 

@@ -74,9 +74,10 @@ Public Class frm_DB_export
             ' The file name without extension is taken as the database id; a missing row gives an
             ' empty title.
             Dim s_fa_ft_sql As String = CStr(gd.cls_DBM.cls_MySQL_indexer.sql_ExecuteScalar("SELECT s_doc_title FROM _documents_indexed WHERE id = '" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(s_fa_id) & "'"))
+            Dim b_by_id As Boolean = (s_fa_ft_sql = "")
             If s_fa_ft_sql <> "" Then
-                ' These counters record where the name came from, before any copy is tried, so an
-                ' item that then fails is also counted under failures.
+                ' These counters record where the name came from, before any copy is tried; an
+                ' item that then fails is taken off them again and counted under failures.
                 Me.i_ctr_export_ok_by_complete_ft += 1
             Else
                 Me.i_ctr_export_ok_by_id += 1
@@ -95,15 +96,16 @@ Public Class frm_DB_export
                         s_7z_file_title = a_7z_filez(0)
                         Dim s_7z_fp_fin As String = Me.s_export_fp & "\" & s_fa_ft_sql
                         ' Rename fails when the target exists, so an earlier export of the same
-                        ' title is deleted first.
-                        If fs.fs_FileExists(s_7z_fp_fin, False) = True Then Kill(s_7z_fp_fin)
+                        ' title is deleted first, unless the extracted file already has that name.
+                        If fs.fs_FileExists(s_7z_fp_fin, False) = True AndAlso Me.s_export_fp & "\" & s_7z_file_title <> s_7z_fp_fin Then Kill(s_7z_fp_fin)
                         ' Rename is skipped when the extracted name already equals the target.
                         If Me.s_export_fp & "\" & s_7z_file_title <> s_7z_fp_fin Then Rename(Me.s_export_fp & "\" & s_7z_file_title, s_7z_fp_fin)
                     End If
                 Else 'export without the 7z program:
-                    FileCopy(s_fa, Me.s_export_fp & "\" & s_fa_ft_sql & ".txt")
+                    FileCopy(s_fa, Me.s_export_fp & "\" & s_fa_ft_sql & If(b_by_id, "", ".txt"))
                 End If
             Catch ex As Exception
+                If b_by_id Then Me.i_ctr_export_ok_by_id -= 1 Else Me.i_ctr_export_ok_by_complete_ft -= 1
                 Me.i_ctr_export_failed += 1
             End Try
             i_item_ct_cur += 1
@@ -136,6 +138,10 @@ Public Class frm_DB_export
         Me.lbl_ctr_export_failures.Text = gts(361) & " " & Me.i_ctr_export_failed
         If Me.b_AbortExport Then
             MsgBox(gts(363), MsgBoxStyle.Critical, gts(101))
+        ElseIf e.Error IsNot Nothing Then
+            ' The export threw (e.g. no indexed documents folder), so it did not finish.
+            lex(e.Error)
+            MsgBox(gts(363) & vbCrLf & e.Error.Message, MsgBoxStyle.Critical, gts(101))
         Else
             MsgBox(gts(362), MsgBoxStyle.Information, gts(101))
         End If

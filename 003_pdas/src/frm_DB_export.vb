@@ -98,6 +98,7 @@ Public Class frm_DB_export
             Dim s_sql_file_title As String = gd.cls_DBM.cls_MySQL_indexer.sql_ExecuteScalar(s_sql)
 
             ' An empty result, whether from no row or no title, counts as a success by ID.
+            Dim b_by_id As Boolean = (s_sql_file_title = "")
             If s_sql_file_title <> "" Then
                 i_ctr_export_ok_by_complete_ft += 1 ' SUCCESS by complete File title match
             Else
@@ -128,11 +129,12 @@ Public Class frm_DB_export
                             Dim s_fp_export_to As String = s_export_fp & "\" & s_sql_file_title
 
                             ' Rename fails when the target already exists, so an earlier export of
-                            ' the same title is deleted first and the new file replaces it.
-                            If fs.fs_FileExists(s_fp_export_to, False) Then Kill(s_fp_export_to)
+                            ' the same title is deleted first and the new file replaces it. An
+                            ' extracted file that already has the target name is the new file itself.
+                            If fs.fs_FileExists(s_fp_export_to, False) AndAlso s_export_fp & "\" & s_extracted_file_name_filtered <> s_fp_export_to Then Kill(s_fp_export_to)
 
                             ' Rename is skipped when the extracted file already has the target
-                            ' name, because deleting the target above would otherwise remove it.
+                            ' name.
                             If s_export_fp & "\" & s_extracted_file_name_filtered <> s_fp_export_to Then
                                 Rename(s_export_fp & "\" & s_extracted_file_name_filtered, s_fp_export_to)
                             End If
@@ -140,12 +142,15 @@ Public Class frm_DB_export
 
 
                     Case Else
-                        FileCopy(s_fp, s_export_fp & "\" & s_sql_file_title & ".txt")
+                        ' A name by ID already ends in .txt.
+                        FileCopy(s_fp, s_export_fp & "\" & s_sql_file_title & If(b_by_id, "", ".txt"))
                 End Select
 
 
             Catch ex As Exception
 
+                ' It was counted above as a success, before the export was tried.
+                If b_by_id Then i_ctr_export_ok_by_id -= 1 Else i_ctr_export_ok_by_complete_ft -= 1
                 i_ctr_export_failed += 1
 
             End Try
@@ -199,6 +204,10 @@ Public Class frm_DB_export
 
         If b_AbortExport = True Then
             MsgBox(gts(363), MsgBoxStyle.Critical, gts(101))
+        ElseIf e.Error IsNot Nothing Then
+            ' The export threw (e.g. no indexed documents folder), so it did not finish.
+            lex(e.Error)
+            MsgBox(gts(363) & vbCrLf & e.Error.Message, MsgBoxStyle.Critical, gts(101))
         Else
             MsgBox(gts(362), MsgBoxStyle.Information, gts(101))
         End If

@@ -52,6 +52,7 @@ Public Class frm_FastImportWizard
                     MsgBox(gts(447) & cls_PDAS_Settings.i_MinimalFreeSapceMbs &
                            " MBs!" & vbCrLf & gts(449) &
                            fs.GetParentFolderFromFNP(cls_PDAS_Settings.s_fp_documents_searched), vbCritical, gts(448))
+                    cb_StartFastImport.Enabled = True
                     Return
                 End If
                 '-------------- ---------------------  -------------------------- ------------------- 
@@ -354,10 +355,15 @@ Public Class frm_FastImportWizard
                     If fs_FileExists(s_new_dest_fnp) Then
                         'dont save file if it exist to prevent file overwrite
                     Else
-                        FileCopy(l_file, s_new_dest_fnp)
+                        ' A source that is gone or locked is logged; the other files are still copied.
+                        Try
+                            FileCopy(l_file, s_new_dest_fnp)
+                        Catch ex As Exception
+                            lex(ex)
+                        End Try
                     End If
                 Next
-                ' This confirmation appears even when some files were skipped.
+                ' This confirmation appears even when some files were skipped or could not be copied.
                 MsgBox(gts(345), vbInformation, gts(101))
 
             End If

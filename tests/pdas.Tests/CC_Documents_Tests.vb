@@ -123,6 +123,36 @@ Public Class CC_Documents_Tests
     End Sub
 
     <Fact>
+    Public Sub Fast_import_copies_the_other_failed_files_when_one_is_gone_and_reports_an_import_that_could_not_run_as_aborted()
+        Dim s_dir As String = BehindTheCheck()
+        Dim s_in As String = MakeFiles(s_dir, "c.bin", "x", "d.bin", "y")
+        Dim s_out As String = Directory.CreateDirectory(Path.Combine(s_dir, "failed")).FullName
+        Using ans As New MsgBoxAnswerer With {.Echo = True}, dlg As New DialogAnswerer
+            dlg.Answer(s_in)
+            ShowCC(ans).cb_ImportDocuments.PerformClick()
+            With F.frm_FastImportWizard
+                .cb_StartFastImport.PerformClick()
+                Assert.True(PumpUntil(Function() ans.Seen.Any(Function(t) t.Item2 = gts(386)), 20000))
+                ' The first failed file is gone before the copy: the second is copied all the same.
+                File.Delete(CStr(.lb_FailedDocs.Items(0)))
+                dlg.Answer(s_out)
+                .cb_CopyFailedFilesToFolder.PerformClick()
+                Assert.Equal({Path.GetFileName(CStr(.lb_FailedDocs.Items(1)))}, Directory.GetFiles(s_out).Select(Function(f) Path.GetFileName(f)))
+                Assert.Equal(gts(345), ans.Seen.Last.Item2)
+                ' The worker cannot reach the database: the import is reported as aborted, with the error.
+                gd.cls_PDAS_Settings.s_DB_connection_string &= ";password=wrong"
+                Dim n As Integer = ans.Seen.Count
+                .cb_StartFastImport.PerformClick()
+                Assert.True(PumpUntil(Function() ans.Seen.Count > n, 20000))
+                Assert.StartsWith(gts(387) & vbCrLf, ans.Seen.Last.Item2)
+                Assert.True(.cb_StartFastImport.Enabled)
+                Assert.Equal("false", Scalar("SELECT s_value FROM _variables WHERE s_name = 'b_maint_mode'"))
+            End With
+        End Using
+        CloseForms(s_dir)
+    End Sub
+
+    <Fact>
     Public Sub Fast_import_over_the_capacity_is_refused_and_OK_opens_the_upgrade()
         Dim s_dir As String = BehindTheCheck()
         Dim s_in As String = MakeFiles(s_dir)
@@ -188,6 +218,34 @@ Public Class CC_Documents_Tests
     End Sub
 
     <Fact>
+    Public Sub Search_counts_only_its_matches_finds_a_day_s_documents_from_that_day_to_that_day_and_goes_on_after_an_unreadable_row()
+        Dim s_dir As String = BehindTheCheck()
+        Using ans As New MsgBoxAnswerer With {.Echo = True}
+            Dim cc As frm_CC = ShowCC(ans)
+            Index("alpha.txt", "beta.txt", "gamma.txt")
+            cc.cb_ShowRcordsMax.Text = "2"
+            cc.tb_DocTitle.Text = "gam"
+            cc.cb_Search.PerformClick()
+            Assert.Equal("1" & gts(166) & "1" & gts(246), cc.tb_SearchResult.Text)
+            Assert.False(cc.cb_Next.Enabled)
+            cc.rb_ByDate.Checked = True
+            cc.dp_from.Value = Today
+            cc.dp_to.Value = Today
+            cc.cb_Search.PerformClick()
+            Assert.Equal({"alpha.txt", "beta.txt"}, Rows(cc))
+            ' A row whose date cannot be read (a zero date) ends that search; the next one works.
+            SqlRun("INSERT INTO _documents_indexed (s_doc_title, d_dt_queued) VALUES ('zero.txt', '0000-00-00 00:00:00')")
+            cc.rb_ByName.Checked = True
+            cc.tb_DocTitle.Text = "zero"
+            cc.cb_Search.PerformClick()
+            cc.tb_DocTitle.Text = "bet"
+            cc.cb_Search.PerformClick()
+            Assert.Equal({"beta.txt"}, Rows(cc))
+        End Using
+        CloseForms(s_dir)
+    End Sub
+
+    <Fact>
     Public Sub Open_export_and_delete_the_selected_and_the_searched_documents()
         Dim s_dir As String = BehindTheCheck()
         Dim s_export As String = Path.Combine(s_dir, "exported.txt")
@@ -241,12 +299,37 @@ Public Class CC_Documents_Tests
                 .tb_export_folder.Text = s_out
                 .cb_Start.PerformClick()
                 Assert.True(PumpUntil(Function() ans.Seen.Last.Item2 = gts(362), 10000))
-                Assert.Equal({"alpha.txt.txt", "beta.txt.txt", "gamma.txt", "notes.txt.txt"}, Directory.GetFiles(s_out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                Assert.Equal({"alpha.txt.txt", "beta.txt.txt", "gamma.txt", "notes.txt"}, Directory.GetFiles(s_out).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
                 Assert.Equal("The text of beta.txt for the store.", File.ReadAllText(Path.Combine(s_out, "beta.txt.txt")))
                 Assert.Equal("Packed text of gamma.", File.ReadAllText(Path.Combine(s_out, "gamma.txt")))
                 Assert.Equal({gts(359) & " 3", gts(360) & " 1", gts(361) & " 0"}, {.lbl_ctr_success_by_ft.Text, .lbl_ctr_success_by_id_only.Text, .lbl_ctr_export_failures.Text})
             End With
             Assert.True(StubLogHas(s_dir, "explorer " & s_out))
+        End Using
+        CloseForms(s_dir)
+    End Sub
+
+    <Fact>
+    Public Sub Database_export_keeps_an_unpacked_text_already_under_its_name_and_reports_a_missing_store_as_aborted()
+        Dim s_dir As String = BehindTheCheck()
+        Dim s_out As String = Directory.CreateDirectory(Path.Combine(s_dir, "export")).FullName
+        Using ans As New MsgBoxAnswerer With {.Echo = True}, dlg As New DialogAnswerer
+            Dim cc As frm_CC = ShowCC(ans)
+            ' A stored .7z with no row: it is named by its id, 3.txt, the name of the text it holds.
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "gamma.7z"), Path.Combine(gd.cls_PDAS_Settings.s_fp_indexed_documents, "3.7z"))
+            dlg.Answer(s_out)
+            cc.cb_ExportDB_plaintexts.PerformClick()
+            With F.frm_DB_export
+                .cb_Start.PerformClick()
+                Assert.True(PumpUntil(Function() ans.Seen.Last.Item2 = gts(362), 10000))
+                Assert.Equal("Packed text of gamma.", File.ReadAllText(Path.Combine(s_out, "3.txt")))
+                Directory.Delete(gd.cls_PDAS_Settings.s_fp_indexed_documents, True)
+                Dim n As Integer = ans.Seen.Count
+                .cb_Start.PerformClick()
+                Assert.True(PumpUntil(Function() ans.Seen.Count > n, 10000))
+                Assert.StartsWith(gts(363) & vbCrLf, ans.Seen.Last.Item2)
+                Assert.True(.cb_Start.Enabled)
+            End With
         End Using
         CloseForms(s_dir)
     End Sub
