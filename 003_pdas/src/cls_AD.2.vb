@@ -41,7 +41,8 @@ Public Class cls_AD
     End Enum
     ''' <summary>
     ''' Replacing the WithEvents worker unhooks the old one, so a download still running cannot
-    ''' raise completion events here.
+    ''' raise completion events here, and ProcessDownload stops it before it writes the file or the
+    ''' fields.
     ''' </summary>
     Public Sub Abort()
         b_BlockFinishEvent = True
@@ -82,8 +83,9 @@ Public Class cls_AD
     Private Sub obj_WC_UploadStringCompleted(ByVal sender As Object, ByVal e As System.Net.UploadStringCompletedEventArgs) Handles obj_WC.UploadStringCompleted
         Try
             Dim s_R As String = ""
-            ' A null result is turned into "" so handlers always receive a string.
-            If e.Result Is Nothing Then
+            ' A null result, or a failed or cancelled upload (whose e.Result would throw), is turned
+            ' into "" so handlers always receive a string.
+            If e.Error IsNot Nothing OrElse e.Cancelled OrElse e.Result Is Nothing Then
                 s_R = ""
             Else
                 s_R = e.Result
@@ -100,9 +102,9 @@ Public Class cls_AD
         Select Case pen_AT
 
             Case pen_ActionType.Download2File
-                ProcessDownload()
+                ProcessDownload(sender)
             Case pen_ActionType.Download2String
-                ProcessDownload()
+                ProcessDownload(sender)
 
 
             Case pen_ActionType.UploadFile
@@ -131,7 +133,7 @@ Public Class cls_AD
                     .s_FNP = s_vFnp
                 End With
                 RaiseEvent DownloadToFileCompleted(cls_ADR, Nothing)
-
+                Exit Sub
             End If
 
             If WR Is Nothing Then
@@ -162,7 +164,11 @@ Public Class cls_AD
     Public Event DownloadToStringCompleted(ByVal cls_ADResult As cls_ADResult, ByRef obj_WR As WebResponse)
     Public Event DownloadToFileCompleted(ByVal cls_ADResult As cls_ADResult, ByRef obj_WR As WebResponse)
     Public Event StringUploadCompleted(ByVal s_ServerReply As String)
-    Private Sub ProcessDownload()
+    ''' <summary>
+    ''' o_BW is the worker running it. Once Abort or a new download has replaced that worker, it
+    ''' leaves the file, the fields and cls_ADR to the new one.
+    ''' </summary>
+    Private Sub ProcessDownload(ByVal o_BW As Object)
 
         Try ' download file to disk
 
@@ -180,18 +186,27 @@ Public Class cls_AD
                     .UserAgent = suggestedUserAgent
                 End With
                 wrs_File = wrq_File.GetResponse()
-                br_Reader = New BinaryReader(wrs_File.GetResponseStream())
-                fs_Target = New FileStream(s_vFnp, FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write)
-                bt_Data = br_Reader.ReadBytes(CInt(wrs_File.ContentLength))
-                fs_Target.Write(bt_Data, 0, bt_Data.Length)
-                fs_Target.Close()
-                br_Reader.Close()
+                Using wrs_File
+                    br_Reader = New BinaryReader(wrs_File.GetResponseStream())
+                    If o_BW IsNot obj_BW Then Exit Sub
+                    fs_Target = New FileStream(s_vFnp, FileMode.Create, FileAccess.Write, FileShare.Write)
+                    Using fs_Target
+                        ' Reads the body to its end, also when the server sends no Content-Length
+                        ' (chunked).
+                        Dim ms_Body As New MemoryStream
+                        br_Reader.BaseStream.CopyTo(ms_Body)
+                        bt_Data = ms_Body.ToArray()
+                        fs_Target.Write(bt_Data, 0, bt_Data.Length)
+                        fs_Target.Close()
+                        br_Reader.Close()
+                    End Using
+                End Using
+                If o_BW IsNot obj_BW Then Exit Sub
                 If bt_Data.Length <> 0 Then cls_ADR.b_Success = True
             Else
                 Dim q As HttpWebRequest = HttpWebRequest.Create(s_vUrl)
-                ' Sends the current Windows credentials to servers that ask for integrated
-                ' authentication.
-                q.UseDefaultCredentials = True
+                ' Sends no Windows credentials, whatever server the address names.
+                q.UseDefaultCredentials = False
 
 
                 If s_iCookie <> "" Then q.Headers.Set(HttpRequestHeader.Cookie, s_iCookie)
@@ -202,11 +217,11 @@ Public Class cls_AD
                 q.AllowAutoRedirect = True
                 ' Only a hint to the server; the charset it actually replies with is read below.
                 q.Headers.Add(HttpRequestHeader.AcceptCharset, "utf8")
-                WR = q.GetResponse()
+                Dim wr_Run As WebResponse = q.GetResponse()
 
                 ' actual magic begins here! 
                 Dim o_RegContentType As System.Text.RegularExpressions.Match = _
-                    System.Text.RegularExpressions.Regex.Match(WR.ContentType, "(charset|encoding)=(.+)$")
+                    System.Text.RegularExpressions.Regex.Match(wr_Run.ContentType, "(charset|encoding)=(.+)$")
                 Dim encodingsFound As New List(Of String)
                 If (o_RegContentType.Success) Then
                     encodingsFound.Add(o_RegContentType.Groups(2).Value)
@@ -214,7 +229,7 @@ Public Class cls_AD
 
 
                 Dim data As New List(Of Byte)
-                Dim targetStream As Stream = WR.GetResponseStream()
+                Dim targetStream As Stream = wr_Run.GetResponseStream()
 
 
                 Dim buff As Byte() = New Byte(1) {}
@@ -223,6 +238,9 @@ Public Class cls_AD
                 While (targetStream.Read(buff, 0, 1) > 0)
                     data.Add(buff(0))
                 End While
+                targetStream.Close()
+                If o_BW IsNot obj_BW Then Exit Sub
+                WR = wr_Run
                 If Not b_ToFile Then
                     Dim encoding As Encoding = Nothing
                     Dim bytes() As Byte = data.ToArray()
@@ -271,6 +289,7 @@ Public Class cls_AD
             ' This runs on the worker thread, so the exception is stored for RunWorkerCompleted
             ' instead of being raised.
             System.Diagnostics.Debug.Print("cls_ad ex: " & ex.Message & vbNewLine & "-->url:" & s_vUrl)
+            If o_BW IsNot obj_BW Then Exit Sub
             b_bw_Success = False
             ex_bw_Ex = ex
             Exit Sub

@@ -5,7 +5,8 @@ Imports System.Text
 
 ''' <summary>
 ''' Runs one download at a time on a BackgroundWorker. ProcessDownload fills fields on the worker
-''' thread, and RunWorkerCompleted turns them into cls_ADR and raises the matching event.
+''' thread while that worker is still the current one, and RunWorkerCompleted turns them into cls_ADR
+''' and raises the matching event.
 ''' </summary>
 Public Class cls_AD
     Private Enum pen_ActionType
@@ -85,7 +86,8 @@ Public Class cls_AD
         cls_ADR = New cls_ADResult
         cls_Timer.Enabled = True
         ' Assigning a WithEvents field moves the handlers to the new worker, so a download still
-        ' running on the old one never raises completion here.
+        ' running on the old one never raises completion here, and ProcessDownload stops it before
+        ' it writes the file or the fields.
         obj_BW = New System.ComponentModel.BackgroundWorker
     End Sub
 
@@ -121,9 +123,8 @@ Public Class cls_AD
     Private Sub obj_WC_UploadStringCompleted(sender As Object, e As System.Net.UploadStringCompletedEventArgs) Handles obj_WC.UploadStringCompleted
         Try
             Dim s_Result As String = ""
-            ' Reading e.Result throws when the upload failed or was cancelled; the catch logs it
-            ' and StringUploadCompleted is not raised.
-            If e.Result Is Nothing Then
+            ' A failed or cancelled upload (whose e.Result would throw) is reported as "".
+            If e.Error IsNot Nothing OrElse e.Cancelled OrElse e.Result Is Nothing Then
                 s_Result = ""
             Else
                 s_Result = e.Result
@@ -140,8 +141,8 @@ Public Class cls_AD
     Private Sub obj_BW_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles obj_BW.DoWork
         ' Both download kinds go through ProcessDownload, which picks its path from b_ToFile.
         Select Case pen_AT
-            Case pen_ActionType.Download2File : ProcessDownload()
-            Case pen_ActionType.Download2String : ProcessDownload()
+            Case pen_ActionType.Download2File : ProcessDownload(sender)
+            Case pen_ActionType.Download2String : ProcessDownload(sender)
             Case pen_ActionType.UploadFile
 
         End Select
@@ -194,7 +195,11 @@ Public Class cls_AD
     End Sub
     '#finish
 
-    Private Sub ProcessDownload()
+    ''' <summary>
+    ''' o_BW is the worker running it. Once Abort or a new download has replaced that worker, it
+    ''' leaves the file, the fields and cls_ADR to the new one.
+    ''' </summary>
+    Private Sub ProcessDownload(ByVal o_BW As Object)
         Try
             Dim bufferBytes(1023) As Byte
 
@@ -204,8 +209,8 @@ Public Class cls_AD
 
             Dim req = WebRequest.Create(s_vUrl), my_http = CType(req, HttpWebRequest)
 
-            ' Sends the process's Windows credentials if the server asks for authentication.
-            my_http.UseDefaultCredentials = True
+            ' Sends no Windows credentials, whatever server the address names.
+            my_http.UseDefaultCredentials = False
 
             ''add cookies
             If s_iCookie <> "" Then my_http.Headers.Set(HttpRequestHeader.Cookie, s_iCookie)
@@ -218,11 +223,11 @@ Public Class cls_AD
             my_http.Headers.Add(HttpRequestHeader.AcceptCharset, "utf8")
 
 
-            WR = my_http.GetResponse
+            Dim vWR As WebResponse = my_http.GetResponse
 
 
             ''trying to detect encoding, try here
-            Dim match = Text.RegularExpressions.Regex.Match(WR.ContentType, "(charset|encoding)=(.+)$")
+            Dim match = Text.RegularExpressions.Regex.Match(vWR.ContentType, "(charset|encoding)=(.+)$")
             Dim encodings As New List(Of String)
 
             If match.Success Then
@@ -230,13 +235,16 @@ Public Class cls_AD
             End If
 
             Dim content As New List(Of Byte)
-            Dim pageStream As IO.Stream = WR.GetResponseStream
+            Dim pageStream As IO.Stream = vWR.GetResponseStream
             Dim buf(1) As Byte
 
             ' Reads one byte per call until end of stream; the whole body is held in memory.
             Do While pageStream.Read(buf, 0, 1) > 0
                 content.Add(buf(0))
             Loop
+            pageStream.Close()
+            If o_BW IsNot obj_BW Then Exit Sub
+            WR = vWR
 
             If b_ToFile = False Then GoTo pDLX
 pDF:        Dim my_http_2 As HttpWebRequest = CType(WebRequest.Create(s_vUrl), HttpWebRequest)
@@ -248,19 +256,24 @@ pDF:        Dim my_http_2 As HttpWebRequest = CType(WebRequest.Create(s_vUrl), H
             Dim s_ua2 = "rua"
             my_http_2.UserAgent = s_ua2
 
-            Dim vCX As HttpWebResponse = CType(my_http_2.GetResponse, HttpWebResponse)
-            Dim vBR As New BinaryReader(vCX.GetResponseStream)
-            Dim vFS As New FileStream(s_vFnp, FileMode.OpenOrCreate, FileAccess.Write, FileShare.Write)
+            Using vCX As HttpWebResponse = CType(my_http_2.GetResponse, HttpWebResponse)
+                Dim vBR As New BinaryReader(vCX.GetResponseStream)
+                If o_BW IsNot obj_BW Then Exit Sub
+                Using vFS As New FileStream(s_vFnp, FileMode.Create, FileAccess.Write, FileShare.Write)
 
-            ' Reads at most Content-Length bytes. A response without that header gives -1, which
-            ' ReadBytes rejects, so the download fails.
-            Dim bin_file() As Byte = vBR.ReadBytes(CInt(vCX.ContentLength))
-            vFS.Write(bin_file, 0, bin_file.Length)
+                    ' Reads the body to its end, also when the server sends no Content-Length (chunked).
+                    Dim ms_Body As New MemoryStream
+                    vBR.BaseStream.CopyTo(ms_Body)
+                    Dim bin_file() As Byte = ms_Body.ToArray
+                    vFS.Write(bin_file, 0, bin_file.Length)
 
 
-            vFS.Close()
-            vBR.Close()
-            If bin_file.Length <> 0 Then cls_ADR.b_Success = True
+                    vFS.Close()
+                    vBR.Close()
+                    If o_BW IsNot obj_BW Then Exit Sub
+                    If bin_file.Length <> 0 Then cls_ADR.b_Success = True
+                End Using
+            End Using
             GoTo pDone
 
 pDLX:       Dim obj_Encoding As Encoding = Nothing
@@ -297,6 +310,7 @@ pDone:      b_bw_Success = True
             cls_ADR.s_ReasonDesc = "ok"
         Catch ex As Exception
             Debug.Print("cls_ad ex: " & ex.Message & vbNewLine & "-->url:" & s_vUrl)
+            If o_BW IsNot obj_BW Then Exit Sub
             b_bw_Success = False
             ex_bw_Ex = ex
         End Try

@@ -107,4 +107,86 @@ Public Class CC_Reg_Tests
         pdas.My.MyProject.Forms.frm_UpdateIsAvailiable.cb_Quit.PerformClick()
         Assert.True(False, "End was not reached")
     End Sub
+
+    ''' <summary>
+    ''' The registration screen's downloader (cls_AD) against a local server on a free port, serving each
+    ''' request on its own thread with answer(path, response) until disposed.
+    ''' </summary>
+    Private Shared Function Serve(ByVal answer As Action(Of String, Net.HttpListenerResponse), ByRef s_base As String) As Net.HttpListener
+        Dim tl As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        tl.Start()
+        s_base = "http://127.0.0.1:" & CType(tl.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        tl.Stop()
+        Dim hl As New Net.HttpListener
+        hl.Prefixes.Add(s_base)
+        hl.Start()
+        Task.Run(Sub()
+                     Try
+                         While True
+                             Dim c As Net.HttpListenerContext = hl.GetContext
+                             Task.Run(Sub() answer(c.Request.Url.AbsolutePath, c.Response))
+                         End While
+                     Catch ex As Exception ' the listener was closed
+                     End Try
+                 End Sub)
+        Return hl
+    End Function
+
+    Private Shared Sub Reply(ByVal r As Net.HttpListenerResponse, ByVal s_body As String, Optional ByVal i_status As Integer = 200)
+        r.StatusCode = i_status
+        r.SendChunked = True
+        Dim bt() As Byte = Text.Encoding.ASCII.GetBytes(s_body)
+        r.OutputStream.Write(bt, 0, bt.Length)
+        r.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Downloader_saves_a_chunked_reply_over_a_longer_file_and_a_replaced_download_leaves_the_new_file_alone()
+        BehindTheCheck()
+        Dim s_base As String = ""
+        Using hl As Net.HttpListener = Serve(Sub(s_path, r)
+                                                 If s_path = "/old" Then Threading.Thread.Sleep(1500)
+                                                 Reply(r, s_path.Substring(1))
+                                             End Sub, s_base)
+            Dim ad As New cls_AD, l_done As New List(Of cls_AD.cls_ADResult)
+            AddHandler ad.DownloadToFileCompleted, Sub(res As cls_AD.cls_ADResult, ByRef wr As Net.WebResponse) l_done.Add(res)
+            Dim s_fnp As String = Path.Combine(CurDir(), "update.bin")
+            File.WriteAllText(s_fnp, "longer than the reply")
+            ad.DownloadToFile(s_base & "new", s_fnp, "")
+            Assert.True(PumpUntil(Function() l_done.Count = 1, 5000))
+            Assert.True(l_done(0).b_Success, l_done(0).s_ReasonDesc)
+            Assert.Equal("new", File.ReadAllText(s_fnp))
+            ' A download started while an earlier one still waits for its reply.
+            ad.DownloadToFile(s_base & "old", Path.Combine(CurDir(), "old.bin"), "")
+            Pump(500)
+            ad.DownloadToFile(s_base & "new", s_fnp, "")
+            Assert.True(PumpUntil(Function() l_done.Count = 2, 5000))
+            Pump(2000) ' the earlier one gets its reply
+            Assert.Equal("new", File.ReadAllText(s_fnp))
+            Assert.False(File.Exists(Path.Combine(CurDir(), "old.bin")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Downloader_downloads_into_a_missing_folder_fail_and_free_their_connection_a_failed_upload_is_reported()
+        BehindTheCheck()
+        Dim s_base As String = ""
+        Using hl As Net.HttpListener = Serve(Sub(s_path, r) Reply(r, "reply", If(s_path = "/upload", 500, 200)), s_base)
+            Dim ad As New cls_AD, l_done As New List(Of cls_AD.cls_ADResult), l_replies As New List(Of String)
+            AddHandler ad.DownloadToFileCompleted, Sub(res As cls_AD.cls_ADResult, ByRef wr As Net.WebResponse) l_done.Add(res)
+            AddHandler ad.StringUploadCompleted, Sub(s) l_replies.Add(s)
+            ' A reply left open holds one of the client's two connections to the server; with both held,
+            ' the third download would wait for its 10 s timeout.
+            For Each s_fnp As String In {"missing/a.bin", "missing/b.bin", "c.bin"}
+                Dim i_before As Integer = l_done.Count
+                ad.DownloadToFile(s_base & "file", Path.Combine(CurDir(), s_fnp), "")
+                Assert.True(PumpUntil(Function() l_done.Count > i_before, 15000))
+            Next
+            Assert.Equal({False, False, True}, l_done.Select(Function(x) x.b_Success))
+            Assert.Equal("reply", File.ReadAllText(Path.Combine(CurDir(), "c.bin")))
+            ad.obj_WC.UploadStringAsync(New Uri(s_base & "upload"), "data")
+            Assert.True(PumpUntil(Function() l_replies.Count = 1, 5000))
+            Assert.Equal("", l_replies(0))
+        End Using
+    End Sub
 End Class
