@@ -13,7 +13,7 @@ Public Class cls_Serializer
             SyncLock Me
                 If cls_Class Is Nothing Then Exit Sub
 
-                Using fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.Write)
+                Using fs_Stream As New FileStream(s_fnp, FileMode.Create, FileAccess.Write)
                 Dim fm_formatter As New BinaryFormatter
                 fm_formatter.Serialize(fs_Stream, cls_Class)
                 fs_Stream.Flush()
