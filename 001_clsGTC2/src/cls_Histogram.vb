@@ -40,7 +40,7 @@ Public Class cls_Histogram
         Dim lstValidPoints As New List(Of cls_SimPoint)
         ' Rebuilds the bands for the cluster's own width and height, so each point is shifted into
         ' rectangle-local coordinates below.
-        init(c._rect.Width, c._rect.Height, 14)
+        init(c._rect.Width, c._rect.Height, i_BandsCount)
         Dim tmpPoint As New Point
 
         For Each sp As cls_SimPoint In c.lst_SimPoints
@@ -252,7 +252,7 @@ Public Class cls_Histogram
 
         ' if the total angles equal ~2pi,
         ' the point is inside, else it is outside
-        Return (Math.Abs(totalAngle) > 0.000001)
+        Return (Math.Abs(totalAngle) > Math.PI)
 
     End Function
 

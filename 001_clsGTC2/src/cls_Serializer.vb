@@ -10,11 +10,12 @@ Public Class cls_Serializer
         Try
             SyncLock Me
                 If cls_Class Is Nothing Then Return
-                Dim fs As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.Write)
-                Dim formatter As New BinaryFormatter
-                formatter.Serialize(fs, cls_Class)
-                fs.Flush()
-                fs.Close()
+                Using fs As New FileStream(s_fnp, FileMode.Create, FileAccess.Write)
+                    Dim formatter As New BinaryFormatter
+                    formatter.Serialize(fs, cls_Class)
+                    fs.Flush()
+                    fs.Close()
+                End Using
             End SyncLock
         Catch ex As Exception
             fs.lex(ex)

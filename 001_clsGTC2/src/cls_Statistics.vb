@@ -43,6 +43,7 @@ Public Class cls_Statistics
     Public Function _calculate_TruncatedMean(a_input() As Integer, ByVal i_CutPercent As Integer) As Integer
         Dim i_LastIndex As Integer = a_input.GetUpperBound(0)
         Dim i_CutLength As Integer = Math.Ceiling(i_CutPercent * i_LastIndex / 100)
+        a_input = a_input.Clone ' sorts a copy; the caller's array keeps its order
         Array.Sort(a_input)
         Dim a_ret() As Integer = New Integer(i_LastIndex - i_CutLength * 2) {}
         Array.Copy(a_input, i_CutLength, a_ret, 0, i_LastIndex - i_CutLength * 2 + 1)
@@ -51,6 +52,7 @@ Public Class cls_Statistics
 
     Public Function _calculate_TruncatedMean_opti(a_input() As Integer, ByVal i_CutPercent As Integer) As Integer
         Dim i_CutLength As Integer = Math.Ceiling(i_CutPercent * a_input.GetUpperBound(0) / 100)
+        a_input = a_input.Clone ' sorts a copy; the caller's array keeps its order
         Array.Sort(a_input)
         Dim a_ret() As Integer = New Integer(a_input.GetUpperBound(0) - i_CutLength * 2) {}
         Array.Copy(a_input, i_CutLength, a_ret, 0, a_input.GetUpperBound(0) - i_CutLength * 2 + 1)

@@ -73,7 +73,7 @@ Public Class cls_Text_ex
             Dim i_Charcount As Integer = 0
             Dim sb_FP As New System.Text.StringBuilder
             Dim sb_temp As New System.Text.StringBuilder
-            If ptr_gs.cls_Parameters.b_DoUseParallel = False Then
+            If ptr_gs.cls_Parameters.b_DoUseParallel = True Then
                 Parallel.ForEach(Of cls_Sentence)(Me.lst_Sentences, Sub(s)
                                                                         ' Each sentence gets its own builder because _get_FP
                                                                         ' appends to and clears the builder it is given.
@@ -85,7 +85,11 @@ Public Class cls_Text_ex
                                                                             Next
                                                                         End If
                                                                         If .b_swng_GenerateFPs = True Then
-                                                                            _generate_FPs_from_SWNGs(s)
+                                                                            ' It turns sorting on for its own n-grams while it runs, so
+                                                                            ' no other sentence's fingerprint is added meanwhile.
+                                                                            SyncLock Me
+                                                                                _generate_FPs_from_SWNGs(s)
+                                                                            End SyncLock
                                                                         End If
                                                                     End Sub)
             Else
@@ -95,6 +99,9 @@ Public Class cls_Text_ex
                         For i = 0 To s.sa_words.GetUpperBound(0) Step .i_FP_step
                             _get_FP(s.sa_words, i, s, sb_FP)
                         Next
+                    End If
+                    If .b_swng_GenerateFPs = True Then
+                        _generate_FPs_from_SWNGs(s)
                     End If
                 Next
             End If
@@ -192,11 +199,13 @@ Public Class cls_Text_ex
             End If
 
             ' The stored text and hash are the sorted ones; the caller's builder stays as it is.
-            If ptr_gs.cls_Parameters.b_DoFPAlphaSort = True Then
-                Dim sb_sorted As New Text.StringBuilder(.s_FP)
-                _alpha_sort_FP(sb_sorted)
-                .s_FP = sb_sorted.ToString
-            End If
+            SyncLock Me
+                If ptr_gs.cls_Parameters.b_DoFPAlphaSort = True Then
+                    Dim sb_sorted As New Text.StringBuilder(.s_FP)
+                    _alpha_sort_FP(sb_sorted)
+                    .s_FP = sb_sorted.ToString
+                End If
+            End SyncLock
 
             .cls_Sentence = s
             .pen_Type = pen_fpt
@@ -211,16 +220,18 @@ Public Class cls_Text_ex
 
         Dim i_idx As Integer = 0
         ' Keys are handed out as 0, 1, 2, … in insertion order. dic_FPs_hashes maps each hash to
-        ' every key that has it.
-        i_idx = Me.dic_FPs.Count
-        dic_FPs.Add(i_idx, new_fp)
-        If dic_FPs_hashes.ContainsKey(new_fp.i_Hash) Then
-            dic_FPs_hashes(new_fp.i_Hash).Add(i_idx)
-        Else
-            Dim lst_temp As New List(Of Integer)
-            lst_temp.Add(i_idx)
-            dic_FPs_hashes.Add(new_fp.i_Hash, lst_temp)
-        End If
+        ' every key that has it. Sentences loaded in parallel add one at a time.
+        SyncLock Me
+            i_idx = Me.dic_FPs.Count
+            dic_FPs.Add(i_idx, new_fp)
+            If dic_FPs_hashes.ContainsKey(new_fp.i_Hash) Then
+                dic_FPs_hashes(new_fp.i_Hash).Add(i_idx)
+            Else
+                Dim lst_temp As New List(Of Integer)
+                lst_temp.Add(i_idx)
+                dic_FPs_hashes.Add(new_fp.i_Hash, lst_temp)
+            End If
+        End SyncLock
     End Sub
 
     Private Sub _stem_FP(ByRef sb_FP As System.Text.StringBuilder)

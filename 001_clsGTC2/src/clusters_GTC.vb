@@ -203,7 +203,8 @@ End Class
     Implements Generic.IComparer(Of cls_SimPoint)
     Private p_zero As New Point(0, 0)
     ''' <summary>
-    ''' Never returns 0. A Nothing argument on either side sorts as greater.
+    ''' Points at the same rounded distance compare equal. A Nothing argument on either side sorts
+    ''' as greater.
     ''' </summary>
     Public Function Compare(ByVal p1 As cls_SimPoint, ByVal p2 As cls_SimPoint) As Integer Implements IComparer(Of cls_SimPoint).Compare
         If p1 Is Nothing Or p2 Is Nothing Then
@@ -214,9 +215,10 @@ End Class
         Dim d2 As Double = _euc_Distance_int(Me.p_zero, p2.p)
         If d1 > d2 Then
             Return 1
-        Else
+        ElseIf d1 < d2 Then
             Return -1
         End If
+        Return 0
 
     End Function
     ''' <summary>
@@ -241,12 +243,13 @@ End Class
     End Sub
 
     Public Function Compare(x As cls_SimPoint, y As cls_SimPoint) As Integer Implements IComparer(Of cls_SimPoint).Compare
-        ' The ellipse's p_Location is moved to x's point on every call. The result is 0 when y
-        ' falls inside that ellipse and 1 otherwise, never -1.
+        ' The ellipse stays where its owner put it: points inside it come before those outside,
+        ' and two points on the same side compare equal.
         With cls_iEllipse
-            .p_Location = x.p
-            If ._isPoint_InEllipse(y.p) Then
+            If ._isPoint_InEllipse(x.p) = ._isPoint_InEllipse(y.p) Then
                 Return 0
+            ElseIf ._isPoint_InEllipse(x.p) Then
+                Return -1
             Else
                 Return 1
             End If

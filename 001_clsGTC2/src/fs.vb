@@ -120,7 +120,8 @@ Module fs
                 obj_BinaryWrtr.Close()
                 obj_BinaryWrtr = Nothing ' reset variable to its default value (preventing the StreamWriter from being disposed more than once)
             Catch ex As Exception
-
+                res.ErEx = ex
+                res.b_Error = True
             End Try
         Catch ex As Exception
             res.ErEx = ex

@@ -17,6 +17,7 @@ Public Class GeometryTests
         Dim c = _cluster(New Rectangle(100, 200, 100, 100), New Point(110, 210), New Point(120, 220), New Point(130, 230), New Point(140, 240))
         Dim h As New cls_Histogram
         h._build_histogram(c, 12)
+        Assert.Equal(10, h.lst_BandsPolygons.Count)
         Assert.Equal(100, h._DiagonalFPsPercent())
         Assert.Equal(14, c.i_MAD)
         c.lst_SimPoints.Add(New cls_SimPoint With {.p = New Point(190, 205)})
@@ -86,6 +87,29 @@ Public Class GeometryTests
         Dim lst As New List(Of cls_Cluster2) From {c, b, a}
         lst.Sort(New ic_Cluster2_ByTotalSquare_Desc)
         Assert.Equal({a, b, c}, lst)
+    End Sub
+
+    <Fact>
+    Public Sub SimPoints_Sort_By_Distance_From_Zero_And_By_The_Ellipse()
+        Dim a = New cls_SimPoint With {.p = New Point(1030, 1040)}
+        Dim b = New cls_SimPoint With {.p = New Point(1040, 1030)}
+        Dim c = New cls_SimPoint With {.p = New Point(1000, 1200)}
+        Dim cz As New ic_SimPoint_by_zero_point
+        Assert.Equal(0, cz.Compare(a, a))
+        Assert.Equal(0, cz.Compare(a, b))
+        Assert.Equal(-1, cz.Compare(a, c))
+        Assert.Equal(1, cz.Compare(c, b))
+        Dim e As New cls_Ellipse With {.i_XRadius = 600, .i_YRadius = 50, .p_Location = New Point(1000, 1000)}
+        Dim cd As New ic_SimPoint_by_distance
+        cd._init(e)
+        Assert.Equal(-1, cd.Compare(a, c))
+        Assert.Equal(1, cd.Compare(c, b))
+        Assert.Equal(0, cd.Compare(a, b))
+        Dim lst As New List(Of cls_SimPoint) From {c, a, c, b}
+        lst.Sort(cd)
+        Assert.Equal(c, lst(2))
+        Assert.Equal(c, lst(3))
+        Assert.Equal(New Point(1000, 1000), e.p_Location)
     End Sub
 
     <Fact>

@@ -55,6 +55,30 @@ Public Class TextTests
     End Sub
 
     <Fact>
+    Public Sub Parallel_And_Sequential_Loads_Give_The_Same_Fingerprints()
+        Dim sb As New Text.StringBuilder
+        For i = 1 To 40
+            sb.Append("it was one of the best of all the mills that there were in the land near " & i & ". ")
+        Next
+        Dim lst As New List(Of String())
+        For Each b In {False, True}
+            Dim gs As New cls_GlobalSpace
+            gs.cls_Parameters.b_DoUseParallel = b
+            gs.cls_Parameters.b_DoFPAlphaSort = False
+            gs.cls_Parameters.b_DoRemoveDuplicateFPs = False
+            Dim t As New cls_Text_ex
+            t._load_text(sb.ToString, gs, True)
+            Assert.False(gs.cls_Parameters.b_DoFPAlphaSort)
+            Dim fps = t.dic_FPs.OrderBy(Function(kv) kv.Key).Select(Function(kv) kv.Value).ToList
+            Dim ia = fps.Select(Function(fp) fp.i_Sentence_ptr).ToArray
+            If Not b Then Assert.Equal(ia.OrderBy(Function(i) i), ia)
+            Assert.Contains(fps, Function(fp) fp.pen_Type = cls_FP.pen_fp_type.sw_ngram)
+            lst.Add(fps.Select(Function(fp) fp.i_FP_offset & " " & fp.pen_Type & " " & fp.s_FP).OrderBy(Function(s) s).ToArray)
+        Next
+        Assert.Equal(lst(0), lst(1))
+    End Sub
+
+    <Fact>
     Public Sub Ngram_Borrows_Up_To_The_Last_Word_Of_The_Next_Sentence()
         ' Start word 3 of the first sentence needs both words of the second: delta echo foxtrot. golf hotel.
         Dim t = _load("alpha bravo charlie delta echo foxtrot. golf hotel.")
