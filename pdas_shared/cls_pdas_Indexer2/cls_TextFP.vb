@@ -13,7 +13,8 @@ Namespace cls_pdas_Indexer2
 
         ''' <summary>
         ''' clsGTC2 with its default parameters, so that indexer and searcher agree. It keeps each
-        ''' n-gram plain and stemmed (two hashes at the same place) and each hash once per text.
+        ''' n-gram plain and stemmed (two hashes at the same place), adds the stop-word n-grams,
+        ''' and keeps each hash once per text.
         ''' Its offsets refer to its lowercased, cleaned copy, which keeps the length and the
         ''' positions of the text given, so they hold for that text.
         ''' </summary>
@@ -33,7 +34,7 @@ Namespace cls_pdas_Indexer2
         ''' <summary>
         ''' End of the n-gram's last word. As clsGTC2 builds them, an n-gram that runs past its
         ''' sentence takes the first words of the next one, and in the last sentence stops at
-        ''' the last word.
+        ''' the last word. A stop-word n-gram is given as many words from its first stop word.
         ''' </summary>
         Private Shared Function _fp_end(ByVal t As cls_Text_ex, ByVal fp As cls_FP, ByVal i_FP_length As Integer) As Integer
             Dim s As cls_Sentence = t.lst_Sentences(fp.i_Sentence_ptr)
