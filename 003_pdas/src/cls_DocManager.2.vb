@@ -198,7 +198,7 @@ Public Class cls_DocManager
                 ' Lets the registration form finish showing before it is moved to the right edge
                 ' of the primary screen's working area.
                 Application.DoEvents()
-                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
                 frm_Reg.tb_Registration.SelectedIndex = 2
                 Dim s_pcf_url As String = ""
                 ' A product id of 0 selects a different base address; the id is appended either

@@ -215,7 +215,7 @@ Public Class cls_DocManager
                 System.Windows.Forms.Application.DoEvents()
 
                 'adjust
-                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Width - frm_Reg.Width
+                frm_Reg.Left = Screen.PrimaryScreen.WorkingArea.Right - frm_Reg.Width
 
                 'show free/premium registration
                 frm_Reg.tb_Registration.SelectedIndex = 2
