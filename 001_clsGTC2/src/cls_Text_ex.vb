@@ -1,4 +1,4 @@
-Imports Uk.Org.Adcock.Parallel
+Imports System.Threading.Tasks
 
 
 ''' <summary>

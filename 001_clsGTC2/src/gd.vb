@@ -1,5 +1,4 @@
 Imports System.Threading
-Imports System.Windows.Forms
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 Friend Module gd

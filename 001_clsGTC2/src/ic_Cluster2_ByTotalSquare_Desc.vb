@@ -1,4 +1,4 @@
-Imports cBigInteger
+Imports System.Numerics
 
 <Serializable()> _
 Public Class ic_Cluster2_ByTotalSquare_Desc : Implements IComparer(Of cls_Cluster2)
