@@ -1,10 +1,10 @@
 Public Class cls_Statistics
-    Public Function _calculate_StatsMode(ByVal array__1() As Integer) As ArrayList
+    Public Function _calculate_StatsMode(ByVal a_input() As Integer) As ArrayList
         Dim array_with_modes As New ArrayList
-        Dim tempArray(array__1.Length - 1) As Integer
-        Dim ClusterArray(array__1.Length - 1, 1) As Integer
+        Dim tempArray(a_input.Length - 1) As Integer
+        Dim ClusterArray(a_input.Length - 1, 1) As Integer
         Dim i, CurrentMode, ClusterIndex As Integer
-        Array.Copy(array__1, tempArray, array__1.Length)
+        Array.Copy(a_input, tempArray, a_input.Length)
         Array.Sort(tempArray)
         CurrentMode = tempArray(0)
         ClusterIndex = 0

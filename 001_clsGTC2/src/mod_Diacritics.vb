@@ -10,13 +10,13 @@ Module mod_Diacritics
         '* to represent the accent.
         '*/
         Dim normalized As [String] = input.Normalize(NormalizationForm.FormD)
-        Dim length__1 As Integer = normalized.Length
-        Dim output__2 As New StringBuilder()
+        Dim i_length As Integer = normalized.Length
+        Dim sb_output As New StringBuilder()
 
         ''*
         '* Iterate through each character
         '*/
-        For i As Integer = 0 To length__1 - 1
+        For i As Integer = 0 To i_length - 1
 
             ''*
             '* Get the Unicode category of each character
@@ -29,7 +29,7 @@ Module mod_Diacritics
             '* to return - use a StringBuilder because it is more efficient.
             '*/
             If ucInfo <> Globalization.UnicodeCategory.NonSpacingMark Then
-                output__2.Append(normalized(i))
+                sb_output.Append(normalized(i))
 
             End If
         Next
@@ -37,12 +37,12 @@ Module mod_Diacritics
         ''*
         '* Special handling for the dotless letter ı
         '*/
-        output__2.Replace("ı", "i")
+        sb_output.Replace("ı", "i")
 
         ''*
         '* Return the string, converting the output from FormD to FormC normalization
         '*/
-        Return output__2.ToString().Normalize(NormalizationForm.FormC)
+        Return sb_output.ToString().Normalize(NormalizationForm.FormC)
 
     End Function
 
