@@ -37,7 +37,7 @@ Module Program
 
         ' Stop words for the TF-IDF tokeniser; they must be set before its first use.
         StopWordsHandler.stopWordsList = New List(Of String)(gs.cls_StopWordsManager.dic_StopWords_complete.Keys).ToArray
-        Console.WriteLine("TF-IDF similarity: " & New cls_TFIDFProcessor().GetSimilarityAsync(s_Text1, s_Text2).ToString("0.000"))
+        Console.WriteLine("TF-IDF similarity: " & New cls_TFIDFProcessor().GetSimilarity(s_Text1, s_Text2).ToString("0.000"))
     End Sub
 
 End Module

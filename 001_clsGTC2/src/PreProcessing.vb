@@ -1,19 +1,19 @@
 Imports System.Text.RegularExpressions
 Public Class cls_TFIDFProcessor
     Private tf As TFIDFMeasure
-    Private sa_Tests(2) As String
+    Private sa_Documents(2) As String
     Dim dbl_iResult As Double
-    Function GetSimilarityAsync(s_Text1 As String, s_Text2 As String) As Double
+    Function GetSimilarity(s_Text1 As String, s_Text2 As String) As Double
         ' The parameters are ByVal, so the caller's strings stay unchanged.
         _preprocess(s_Text1)
         _preprocess(s_Text2)
 
-        sa_Tests(0) = s_Text1
-        sa_Tests(1) = s_Text2
-        sa_Tests(2) = "-"
+        sa_Documents(0) = s_Text1
+        sa_Documents(1) = s_Text2
+        sa_Documents(2) = "-"
         ' Construction fills the shared stop-word table that IsStopword reads.
         Dim st As New StopWordsHandler
-        tf = New TFIDFMeasure(sa_Tests)
+        tf = New TFIDFMeasure(sa_Documents)
         Return tf.GetSimilarity(0, 1)
     End Function
     Sub _preprocess(ByRef t As String)

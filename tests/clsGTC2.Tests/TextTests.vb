@@ -118,9 +118,9 @@ Public Class TextTests
     Public Sub TFIDF_Similarity_Of_Two_Texts()
         Dim tf As New cls_TFIDFProcessor
         Dim s_a = "The old mill stood by the river for two hundred years"
-        Assert.Equal(1.0, tf.GetSimilarityAsync(s_a, s_a), 6)
-        Assert.Equal(0.0, tf.GetSimilarityAsync("alpha bravo charlie delta echo foxtrot", "golf hotel india juliet kilo lima"), 6)
-        Dim dbl = tf.GetSimilarityAsync(s_a, "Farmers brought grain to the old mill by the river")
+        Assert.Equal(1.0, tf.GetSimilarity(s_a, s_a), 6)
+        Assert.Equal(0.0, tf.GetSimilarity("alpha bravo charlie delta echo foxtrot", "golf hotel india juliet kilo lima"), 6)
+        Dim dbl = tf.GetSimilarity(s_a, "Farmers brought grain to the old mill by the river")
         Assert.InRange(dbl, 0.01, 0.99)
     End Sub
 
