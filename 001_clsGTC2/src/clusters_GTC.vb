@@ -180,7 +180,7 @@ End Class
 ''' <summary>
 ''' Orders by smaller X first, with ties broken by smaller Y.
 ''' </summary>
-<Serializable()> Public Class ic_SimPoint_by_X_Desc
+<Serializable()> Public Class ic_SimPoint_by_X_Asc
     Implements Generic.IComparer(Of cls_SimPoint)
     Public Function Compare(x As cls_SimPoint, y As cls_SimPoint) As Integer Implements IComparer(Of cls_SimPoint).Compare
         If x.p.X > y.p.X Then
@@ -261,7 +261,7 @@ End Class
 ''' <summary>
 ''' Orders by larger X first, with ties broken by larger Y.
 ''' </summary>
-<Serializable()> Public Class ic_SimPoint_by_X_Asc
+<Serializable()> Public Class ic_SimPoint_by_X_Desc
     Implements Generic.IComparer(Of cls_SimPoint)
     Public Function Compare(x As cls_SimPoint, y As cls_SimPoint) As Integer Implements IComparer(Of cls_SimPoint).Compare
         If x.p.X < y.p.X Then
