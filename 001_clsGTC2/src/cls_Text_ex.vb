@@ -125,10 +125,9 @@ Public Class cls_Text_ex
         End If
 
         With ptr_gs.cls_Parameters
-            Dim df As Integer = 0
-            df = i_start_word_idx + .i_FP_length - 1
+            Dim i_last_word_idx As Integer = i_start_word_idx + .i_FP_length - 1
             Dim i As Integer
-            For i = i_start_word_idx To df
+            For i = i_start_word_idx To i_last_word_idx
                 ' i has run past this sentence's last word.
                 If i >= (s_words.GetUpperBound(0) + 1) Then
                     ' In the last sentence there is nothing to borrow from, so the shorter n-gram
@@ -136,31 +135,31 @@ Public Class cls_Text_ex
                     ' position in lst_Sentences.
                     If Me.lst_Sentences.Count = s.i_index + 1 Then
                         'reached last fp of the last sentence of the doc
-                        _preprocess_FP(sb_FP, s, i_start_word_idx)
+                        _add_FP_and_variants(sb_FP, s, i_start_word_idx)
                         Exit For
                     End If
-                    Dim s_pre() As String = lst_Sentences.Item(s.i_index + 1).sa_words
+                    Dim sa_next_words() As String = lst_Sentences.Item(s.i_index + 1).sa_words
                     ' Borrowed words come from the next sentence: with i_FP_length 3 and a
                     ' sentence of 5 words (upper bound 4), start 3 takes words 3 and 4 and then
                     ' word 0 of the next sentence (idx = 5 - 4 - 1 = 0).
                     Dim idx As Integer = (i - s_words.GetUpperBound(0) - 1)
-                    If s_pre.GetUpperBound(0) < idx Then
+                    If sa_next_words.GetUpperBound(0) < idx Then
                         Exit For
                     End If
-                    If i < df Then
-                        sb_FP.Append(s_pre(idx) & s_word_spacer)
+                    If i < i_last_word_idx Then
+                        sb_FP.Append(sa_next_words(idx) & s_word_spacer)
                     Else
-                        sb_FP.Append(s_pre(idx))
+                        sb_FP.Append(sa_next_words(idx))
                         'add fp
-                        _preprocess_FP(sb_FP, s, i_start_word_idx)
+                        _add_FP_and_variants(sb_FP, s, i_start_word_idx)
                     End If
                 Else
-                    If i < df Then
+                    If i < i_last_word_idx Then
                         sb_FP.Append(s_words(i) & s_word_spacer)
                     Else
                         sb_FP.Append(s_words(i))
                         'add fp
-                        _preprocess_FP(sb_FP, s, i_start_word_idx)
+                        _add_FP_and_variants(sb_FP, s, i_start_word_idx)
                     End If
                 End If
             Next
@@ -169,7 +168,7 @@ Public Class cls_Text_ex
         End With
     End Sub
 
-    Private Sub _preprocess_FP(ByVal sb_FP As Text.StringBuilder, ByVal s As cls_Sentence, ByVal i_start_word_idx As Integer)
+    Private Sub _add_FP_and_variants(ByVal sb_FP As Text.StringBuilder, ByVal s As cls_Sentence, ByVal i_start_word_idx As Integer)
         With ptr_gs.cls_Parameters
             _add_FP(sb_FP, s, i_start_word_idx)
             ' The plain n-gram is added first. _stem_FP then replaces this builder reference, so
@@ -258,7 +257,7 @@ Public Class cls_Text_ex
             Debug.Print("gtc2: FPs count: " & Me.dic_FPs.Count.ToString)
         End If
         Dim dic_temp As New Dictionary(Of Integer, Integer)
-        Dim dic_idx_to_key As New Dictionary(Of Integer, cls_FP)
+        Dim dic_unique_FPs As New Dictionary(Of Integer, cls_FP)
         Dim lst_temp As New List(Of Integer)
 
         'find wich (unique) fp isn't in the dictionary and add it to the temp dic (uniques index)
@@ -269,7 +268,7 @@ Public Class cls_Text_ex
             ' also count as duplicates.
             If dic_temp.ContainsKey(h) = False Then
                 dic_temp.Add(h, fp_index)
-                dic_idx_to_key.Add(fp_index, Me.dic_FPs(fp_index))
+                dic_unique_FPs.Add(fp_index, Me.dic_FPs(fp_index))
             Else
                 Me.dic_FPs_hashes.Remove(fp_index)
             End If
@@ -277,7 +276,7 @@ Public Class cls_Text_ex
         If ptr_gs.cls_Parameters.b_DoDebugPerformanceInfo = True Then
             Debug.Print("gtc2: FPs uniqueue count: " & dic_temp.Count.ToString)
         End If
-        Me.dic_FPs = dic_idx_to_key
+        Me.dic_FPs = dic_unique_FPs
 
         Dim lst_temp2 As New List(Of Integer)
 
@@ -499,10 +498,10 @@ Public Class cls_Text_ex
             Me.s_OriginalText = sb_text.ToString
         End If
 
-        Dim sa_tokens_regex() As String = {". ", ".""", "! ", "!""", "? ", "?""", "… ", "…""", "» ", "»."}
+        Dim sa_sentence_terminators() As String = {". ", ".""", "! ", "!""", "? ", "?""", "… ", "…""", "» ", "»."}
         Dim li_breaks As New List(Of Integer)
         Dim s_pattern As String
-        For Each s_pattern In sa_tokens_regex
+        For Each s_pattern In sa_sentence_terminators
             start_pos = Me.s_OriginalText.IndexOf(s_pattern, 0, StringComparison.OrdinalIgnoreCase)
             ' IndexOf returns -1 when nothing is left, and a match at position 0 is never a break.
             ' Either case ends the search for this pattern.
