@@ -37,15 +37,15 @@ Public Class cls_Ellipse
         _countEllipseFocusesLocation()
         dbl_D1 = _euc_Distance_int(p, p_F1)
         dbl_D2 = _euc_Distance_int(p, p_F2)
-        Dim dbl_half_MinorAxis As Integer = 0
+        Dim i_half_MajorAxis As Integer = 0
         If Me.i_XRadius > Me.i_YRadius Then
-            dbl_half_MinorAxis = Me.i_XRadius
+            i_half_MajorAxis = Me.i_XRadius
         Else
-            dbl_half_MinorAxis = Me.i_YRadius
+            i_half_MajorAxis = Me.i_YRadius
         End If
 
 
-        If dbl_D1 + dbl_D2 < (2 * (dbl_half_MinorAxis)) Then Return True
+        If dbl_D1 + dbl_D2 < (2 * (i_half_MajorAxis)) Then Return True
 
         Return False
     End Function
@@ -137,10 +137,7 @@ Public Class cls_Ellipse
 
     Public Function _getCoordinateByAngle(ByVal dbl_Angle As Double, ByVal i_Distance As Double) As Point
         dbl_Angle = dbl_Angle * Math.PI / 180
-        Dim p As New Point
-        p = New Point(i_Distance * Math.Cos(dbl_Angle), i_Distance * Math.Sin(dbl_Angle))
-
-        Return p
+        Return New Point(i_Distance * Math.Cos(dbl_Angle), i_Distance * Math.Sin(dbl_Angle))
     End Function
     ''' <summary>
     ''' Rotates about the origin by degrees and rounds to whole pixels, e.g. 90° turns (0, 4) into
