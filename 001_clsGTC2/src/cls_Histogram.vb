@@ -125,11 +125,11 @@ Public Class cls_Histogram
         Dim b As Integer = Math.Ceiling(h / i_BandsCount_1b * 2)
         Dim cx As Integer = 0
         Dim cy As Integer = 0
-        Dim bX As Boolean = True
+        Dim b_LeftEdgeCut As Boolean = True
         Dim ctr1 As Integer = 0
         For Each poly As cls_Polygon In lst_BandsPolygons
 
-            If ctr1 >= (i_BandsCount_1b / 2) Then bX = False
+            If ctr1 >= (i_BandsCount_1b / 2) Then b_LeftEdgeCut = False
 
             For i As Integer = 0 To poly.lst_Points.Count - 1
                 Dim pt As New Point
@@ -140,7 +140,7 @@ Public Class cls_Histogram
                     Case 1
 
                     Case 2
-                        If Not bX Then
+                        If Not b_LeftEdgeCut Then
                             pt.X = w
                             pt.Y = h - b * (ctr1 - (i_BandsCount_1b / 2) + 1)
                         Else

@@ -304,11 +304,11 @@ Module fs
     End Function
 
     Public Function GetExtensionFormFN(ByVal s_FT As String) As String
-        Dim last_slash As Integer
+        Dim last_dot As Integer
         ' InStrRev is 1-based, so Substring starts after the dot: "a.txt" gives "txt". With no dot
         ' the whole name is returned.
-        last_slash = InStrRev(s_FT, ".")
-        Return s_FT.Substring(last_slash)
+        last_dot = InStrRev(s_FT, ".")
+        Return s_FT.Substring(last_dot)
     End Function
 
     Public Function fs_IsFileInUse(ByVal s_fnp As String) As Boolean

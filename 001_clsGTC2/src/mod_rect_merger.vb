@@ -5,8 +5,8 @@ Friend Module mod_rect_merger
 
     Public Sub rect_merge_r2_intact(ByRef r1 As Rectangle, ByRef r2 As Rectangle, ByRef r3 As Rectangle)
 
-        Dim B_merge_code = rect_merge_analyze(r1, r2)
-        Select Case B_merge_code
+        Dim en_merge_code = rect_merge_analyze(r1, r2)
+        Select Case en_merge_code
             Case en_rect_merge.insufficient_height
                 Throw New Exception("rect insufficient_height !")
             Case en_rect_merge.undefined
@@ -42,8 +42,8 @@ Friend Module mod_rect_merger
 
     Public Sub rect_merge_r1_intact(ByRef r1 As Rectangle, ByRef r2 As Rectangle, ByRef r3 As Rectangle)
 
-        Dim B_merge_code = rect_merge_analyze(r1, r2)
-        Select Case B_merge_code
+        Dim en_merge_code = rect_merge_analyze(r1, r2)
+        Select Case en_merge_code
             Case en_rect_merge.insufficient_height
                 Throw New Exception("rect insufficient_height !")
             Case en_rect_merge.undefined
