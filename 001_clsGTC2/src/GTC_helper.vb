@@ -8,7 +8,7 @@ Public Module gtc_helper
     Public Sub _preprocess_nonUnicode(ByRef t As String)
         Dim tSB As New Text.StringBuilder
         tSB.Append(t)
-        tSB.Replace(Chr(12), " ")
+        tSB.Replace(vbFormFeed, " ")
         t = tSB.ToString
     End Sub
 

@@ -27,7 +27,7 @@ Public Class cls_Serializer
         Try
             SyncLock Me
                 Dim fs As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.ReadWrite)
-                Dim cls_Class As New Object
+                Dim cls_Class As Object
                 Dim formatter As New BinaryFormatter
 
                 cls_Class = formatter.Deserialize(fs)

@@ -55,8 +55,7 @@ Public Class cls_SpatialIndex 'this spatial indexing scheme was based upon the w
         If dic_SpatialIndex.ContainsKey(hashCode) Then
             Return dic_SpatialIndex(hashCode)
         Else
-            Dim lsp As New List(Of cls_SimPoint)
-            Return lsp
+            Return New List(Of cls_SimPoint)
         End If
     End Function
 

@@ -12,11 +12,8 @@ Public Class ic_Cluster2_ByTotalSquare_Desc : Implements IComparer(Of cls_Cluste
         Dim h1 As New BigInteger(x._rect.Height)
         Dim l2 As New BigInteger(y._rect.Width)
         Dim h2 As New BigInteger(y._rect.Height)
-        Dim tSq1 As New BigInteger
-        Dim tSq2 As New BigInteger
-
-        tSq1 = l1 * h1
-        tSq2 = l2 * h2
+        Dim tSq1 As BigInteger = l1 * h1
+        Dim tSq2 As BigInteger = l2 * h2
 
         If tSq1 = tSq2 Then
             Return 0
