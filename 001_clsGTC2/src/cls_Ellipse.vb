@@ -135,9 +135,9 @@ Public Class cls_Ellipse
         Return Math.Sqrt((Math.Pow(p1.X - p2.X, 2)) + ((Math.Pow(p1.Y - p2.Y, 2))))
     End Function
 
-    Public Function _getCoordinateByAngle(ByVal dbl_Angle As Double, ByVal i_Distance As Double) As Point
+    Public Function _getCoordinateByAngle(ByVal dbl_Angle As Double, ByVal dbl_Distance As Double) As Point
         dbl_Angle = dbl_Angle * Math.PI / 180
-        Return New Point(i_Distance * Math.Cos(dbl_Angle), i_Distance * Math.Sin(dbl_Angle))
+        Return New Point(dbl_Distance * Math.Cos(dbl_Angle), dbl_Distance * Math.Sin(dbl_Angle))
     End Function
     ''' <summary>
     ''' Rotates about the origin by degrees and rounds to whole pixels, e.g. 90° turns (0, 4) into
