@@ -43,7 +43,7 @@ Public Class cls_pdas_SettingsManager_Tests
     Public Sub Registry_value_lands_in_the_key_the_core_polls()
         Dim s_value As String = Guid.NewGuid.ToString("N")
         Call New cls_pdas_SettingsManager()._reg_value_write("oid", s_value)
-        ' as cls_QM.vb:329-330 reads it
+        ' as cls_QM._reg_command_polling reads it
         Dim reg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server", False)
         Assert.Equal(s_value, reg.GetValue("oid", ""))
         Microsoft.Win32.Registry.Users.OpenSubKey(".DEFAULT\SOFTWARE\SkyLine\Plagiarism Detector Accumulator Server", True).DeleteValue("oid")
