@@ -54,8 +54,7 @@ LABEL_MySQL_connection_recovery:
             End If
         End If
 
-        Dim s_command As String = ""
-        s_command = "SELECT id FROM " & "_queue WHERE i_status = " & CInt(pen_DocStatus.not_defined).ToString &
+        Dim s_command As String = "SELECT id FROM " & "_queue WHERE i_status = " & CInt(pen_DocStatus.not_defined).ToString &
             " AND i_action_type = " & CInt(pen_DocAction.Search).ToString & " ORDER BY id LIMIT 1"
         i_queue_ID = Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteScalar(s_command)
         If i_queue_ID > 0 Then
@@ -171,8 +170,7 @@ LABEL_MySQL_connection_recovery:
                                 End If
 
                             Case pen_DocAction.Search
-                                Dim s_temp1 As String = gd.cls_PDAS_Settings.s_fp_documents_searched & "\" & cls_Doc.i_id_main_queue & ".txt"
-                                fs.stf(s_temp1, cls_Doc.s_PlainText, True, False, True)
+                                fs.stf(gd.cls_PDAS_Settings.s_fp_documents_searched & "\" & cls_Doc.i_id_main_queue & ".txt", cls_Doc.s_PlainText, True, False, True)
 
                                 gd.l("enter: _search_single_document")
                                 _search_single_document(cls_Doc)
@@ -182,7 +180,7 @@ LABEL_MySQL_connection_recovery:
                 Else
 
                     cls_Doc.pen_DocStatus = pen_DocStatus.processed_w_errors
-                    s_meta = _get_te_error_sesc(cls_DL.cls_dl4_result)
+                    s_meta = _get_te_error_desc(cls_DL.cls_dl4_result)
                     cls_Doc.pen_DocError = pen_DocErrors.DLFailure
                     gd.l("_sync_LoadDocument = TE failed: " & cls_DL.cls_dl4_result.pen_error.ToString)
                 End If
@@ -194,7 +192,7 @@ LABEL_MySQL_connection_recovery:
             "SELECT s_doc_title," & cls_Doc.i_indexed_id.ToString() & "," & cls_Doc.i_id_main_queue.ToString() & ",i_action_type,i_status,s_meta_info,s_md5,d_dt_queued,s_ip,s_user_id," &
                 .cls_dStats.i_percent_Plagiarized.ToString() & "," & .cls_dStats.i_percent_Original.ToString() & ", " & .cls_dStats.i_percent_Referenced_total.ToString() & " FROM _queue WHERE id = " & cls_Doc.i_id_main_queue
 
-                Dim i_qfid As String = Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteNonQuery_get_insert_id(s_command)
+                Dim s_completed_id As String = Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteNonQuery_get_insert_id(s_command)
 
                 s_command = "DELETE FROM _queue WHERE id = " & cls_Doc.i_id_main_queue
                 Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteNonQuery(s_command)
@@ -246,7 +244,7 @@ LABEL_FailWholeSession:
     End Function
 
 
-    Private Function _get_te_error_sesc(ByVal cls_dlrc As cls_DocLoader4.cls_dl4_result) As String
+    Private Function _get_te_error_desc(ByVal cls_dlrc As cls_DocLoader4.cls_dl4_result) As String
         Select Case cls_dlrc.pen_error
             Case cls_DocLoader4.cls_dl4_result.doc_load_result_codes.rc_format_not_supported
             Case cls_DocLoader4.cls_dl4_result.doc_load_result_codes.rc_Document_failed_to_load
@@ -272,12 +270,12 @@ LABEL_FailWholeSession:
         Dim sw As New Stopwatch
         sw.Start()
 
-        Dim Cls_pdas_Indexer22 As New cls_pdas_Indexer2.Cls_pdas_Indexer2
-        Dim cls_mq_tm As New cls_pdas_shared.cls_MySQL
+        Dim cls_Indexer As New cls_pdas_Indexer2.Cls_pdas_Indexer2
+        Dim cls_mysql As New cls_pdas_shared.cls_MySQL
 
-        Me.cls_DBM._dbm_init_external_MySQL(cls_mq_tm)
+        Me.cls_DBM._dbm_init_external_MySQL(cls_mysql)
 
-        Cls_pdas_Indexer22._index_document(d, cls_mq_tm, gd.cls_PDAS_Settings)
+        cls_Indexer._index_document(d, cls_mysql, gd.cls_PDAS_Settings)
 
         sw.Stop()
         gd.l("indexed In: " & sw.ElapsedMilliseconds.ToString)
@@ -376,9 +374,7 @@ LABEL_FailWholeSession:
 
 
             s_command = "SELECT id FROM _documents_indexed WHERE s_md5 = '" & EncodeForMySQL(cls_CurPDoc.s_MD5 & "") & "'"
-            Dim i_stored_doc_id_ As Int32 = Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteScalar(s_command)
-
-            i_stored_doc_id = i_stored_doc_id_
+            i_stored_doc_id = Me.cls_DBM.cls_MySQL_mgmt.sql_ExecuteScalar(s_command)
 
             Return True
         Else
