@@ -44,9 +44,9 @@ Public Class cls_ETA
         '----------
         Dim ts = New TimeSpan(0, 0, l_Seconds)
         ' "HH" wraps at 24 hours, so 90000 s shows as 01:00:00.
-        Dim str_Time As New DateTime(ts.Ticks)
+        Dim dt_Time As New DateTime(ts.Ticks)
         '----------
-        SecondsToTimeFormat = str_Time.ToString("HH:mm:ss")
+        SecondsToTimeFormat = dt_Time.ToString("HH:mm:ss")
     End Function
 
     Private Sub tmr_Main_Elapsed(sender As Object, e As Timers.ElapsedEventArgs) Handles tmr_Main.Elapsed
