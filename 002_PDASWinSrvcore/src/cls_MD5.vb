@@ -24,14 +24,10 @@ Public Class cls_MD5
             'byte array to a formatted string.
             'PLEASE NOTE!  calculated MD5 contains symbols, that are FORBIDDEN in FILE SYSTEMS,
             'and I can not use MD5 for filename. As I have to normalaize it, I'll swap them to '0'.
-            Dim s_return As String
 
             ' A 16-byte hash becomes 24 Base64 characters. After the swap to "0", the name cannot
             ' be turned back into the hash.
-            s_return = _normalize_MD5_for_FS(System.Convert.ToBase64String(ByteHash))
-
-
-            Return s_return
+            Return _normalize_MD5_for_FS(System.Convert.ToBase64String(ByteHash))
 
         Catch ex As Exception
             lex(ex, "")

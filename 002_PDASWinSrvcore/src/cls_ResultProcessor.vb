@@ -93,9 +93,8 @@ Public Class cls_ResultProcessor
         ' For example, the title report.txt gives report.bin in the XML results folder.
         Dim s_fnp As String = gd.cls_PDAS_Settings.s_fp_xml_results & "\" & IO.Path.ChangeExtension(cls_iCurSDoc.s_Title, "bin")
         If fs_FileExists(s_fnp, False) = False Then Exit Sub
-        Dim cls_DSR_old As New cls_DocSearchResults
         Dim ocls_Serializer As New cls_Serializer
-        cls_DSR_old = ocls_Serializer._de_serialize_from_file(s_fnp)
+        Dim cls_DSR_old As cls_DocSearchResults = ocls_Serializer._de_serialize_from_file(s_fnp)
         If cls_DSR_old Is Nothing Then Exit Sub
         Dim l_cnt_old As Integer = cls_DSR_old.lst_SuspectedDocs.Count
         Dim l_cnt_new As Integer = cls_NewDSR.lst_SuspectedDocs.Count

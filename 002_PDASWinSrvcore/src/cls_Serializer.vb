@@ -33,9 +33,8 @@ Public Class cls_Serializer
         Try
             SyncLock Me
                 Using fs_Stream As New FileStream(s_fnp, FileMode.OpenOrCreate, FileAccess.ReadWrite)
-                Dim oa_Obj As New Object
                 Dim fm_formatter As New BinaryFormatter
-                oa_Obj = fm_formatter.Deserialize(fs_Stream)
+                Dim oa_Obj As Object = fm_formatter.Deserialize(fs_Stream)
                 fs_Stream.Close()
                 Return oa_Obj
                 End Using

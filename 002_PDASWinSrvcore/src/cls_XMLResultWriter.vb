@@ -20,11 +20,10 @@ Public Class cls_XMLResultWriter
             Dim oa_ As List(Of cls_PlagDesc) = oa_Found_PDs
 
 
-            Dim s_fn As String = ""
             Dim s_fnp As String = ""
 
 
-            s_fn = cls_iCurDoc.i_id_main_queue.ToString
+            Dim s_fn As String = cls_iCurDoc.i_id_main_queue.ToString
 
 
             If gd.cls_PDAS_Settings.b_IsPostProcessing Then

@@ -5,7 +5,6 @@ Public Class cls_XML_Serializer
 
         Try
             Dim x As New XmlSerializer(obj_Object.GetType)
-            Dim s_XML As String = ""
 
             Dim MemoryStream = New System.IO.MemoryStream()
             Dim xtw = New XmlTextWriter(MemoryStream, System.Text.Encoding.UTF8)
@@ -15,9 +14,7 @@ Public Class cls_XML_Serializer
             Dim utf8 = New System.Text.UTF8Encoding()
             ' Encoding.UTF8 writes a byte order mark, which decodes as a leading U+FEFF character.
             ' Substring(1) drops it.
-            s_XML = utf8.GetString(MemoryStream.ToArray()).Substring(1)
-
-            Return s_XML
+            Return utf8.GetString(MemoryStream.ToArray()).Substring(1)
 
         Catch ex As Exception
             lex(ex, "")
@@ -34,9 +31,8 @@ Public Class cls_XML_Serializer
             ' obj_Object must be a non-null instance of the target type, because its type picks
             ' the serializer. On failure it keeps its old value.
             Dim x As New XmlSerializer(obj_Object.GetType)
-            Dim Data() As Byte = Nothing
             Dim utf8 = New System.Text.UTF8Encoding()
-            Data = utf8.GetBytes(s_XMLInput)
+            Dim Data() As Byte = utf8.GetBytes(s_XMLInput)
             Dim ms = New System.IO.MemoryStream(Data)
             Dim xrs As New XmlReaderSettings()
             ' Input with a DOCTYPE throws and is logged, and no external resources are fetched.

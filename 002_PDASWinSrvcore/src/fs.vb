@@ -195,9 +195,7 @@ Friend Module fs
     Public Function GetFileTitleFromFNP(ByVal s_fnp As String) As String
         Try
             '---------------
-            Dim l_idx As Integer = 0
-
-            l_idx = Math.Max(InStrRev(s_fnp, "\"), InStrRev(s_fnp, "/"))
+            Dim l_idx As Integer = Math.Max(InStrRev(s_fnp, "\"), InStrRev(s_fnp, "/"))
             ' With no separator InStrRev returns 0 and the whole string comes back; "C:\a\b.txt"
             ' (or "/a/b.txt") gives "b.txt".
             GetFileTitleFromFNP = Right(s_fnp, s_fnp.Length - l_idx)
@@ -212,9 +210,7 @@ Friend Module fs
     Public Function GetParentFolderFromFNP(ByVal s_fnp As String) As String
         Try
             '---------------
-            Dim l_idx As Integer = 0
-
-            l_idx = InStrRev(s_fnp, "\")
+            Dim l_idx As Integer = InStrRev(s_fnp, "\")
 
             ' "C:\a\b.txt" gives "C:\a". With no backslash Left gets -1, throws, and "" is
             ' returned.

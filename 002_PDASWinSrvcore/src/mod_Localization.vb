@@ -19,12 +19,10 @@ Module mod_Localization
                     s_fn = s_fn_ukraine
             End Select
 
-            Dim o_ior As New cls_IOResult
-
             ' The folder is the numeric language ID (language 1 reads
             ' localizations\1\strings.txt), and this path replaces the file name chosen above.
             s_fn = fs_Trace2App("localizations\" & l_LangID.ToString & "\strings.txt")
-            o_ior = fts(s_fn, False, False, False, Nothing)
+            Dim o_ior As cls_IOResult = fts(s_fn, False, False, False, Nothing)
 
             ' The appended line break means the array always ends with an empty element, so an
             ' empty buffer still gives a usable array.
@@ -57,15 +55,12 @@ Module mod_Localization
     Function ReadMatrix(s_fn As String) As String
 
         Try
-            Dim s_Matrix As String = ""
-
             Dim ior As cls_IOResult = fts(fs_Trace2App("settings\localizations\" & _
                                     cls_PDAS_Settings.pen_UI_Language & _
                                     "\report_matrix\" & s_fn), False, False, False, Nothing)
 
             If ior.b_Error = False Then
-                s_Matrix = ior.s_Buf
-                Return s_Matrix
+                Return ior.s_Buf
             Else
                 lex(ior.ErEx, "")
                 Return ""

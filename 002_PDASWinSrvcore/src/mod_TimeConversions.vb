@@ -7,9 +7,7 @@ Module mod_TimeConversions
         Try
             Dim t As New TimeSpan(0, 0, l_Seconds)
 
-            Dim s As String = FormatTimeSpan(t, True)
-
-            Return s
+            Return FormatTimeSpan(t, True)
         Catch ex As Exception
             lex(ex, "")
             Return "n/a"
