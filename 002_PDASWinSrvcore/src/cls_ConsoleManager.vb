@@ -4,7 +4,7 @@ Public Class cls_ConsoleManager
     ''' Blocks until the tool closes standard output, then returns that text, or "error: " plus the
     ''' message.
     ''' </summary>
-    Function ExecuteAndReadOutput_Async(s_FN As String, s_Arguments As String) As String
+    Function ExecuteAndReadOutput(s_FN As String, s_Arguments As String) As String
         Try
 
             Dim s_Output As String = ""

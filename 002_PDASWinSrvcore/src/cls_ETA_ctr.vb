@@ -13,7 +13,7 @@ Public Class cls_ETA_ctr
                 Return "n/a"
             End If
             Dim l_eta As Long = 0
-            Dim l_units_per_sec As Double = l_ProcessedUnits / l_seconds_passed
+            Dim dbl_units_per_sec As Double = l_ProcessedUnits / l_seconds_passed
 
             If l_OperationSpeedDocsPerSec = 0 Then
                 ' Nothing in this class assigns l_OldValue, so this is 0.
@@ -21,7 +21,7 @@ Public Class cls_ETA_ctr
             Else
                 ' With zero processed units the result is infinite, and the conversion error leads
                 ' to "n/a".
-                l_eta = (l_total_units - l_ProcessedUnits) / l_units_per_sec
+                l_eta = (l_total_units - l_ProcessedUnits) / dbl_units_per_sec
             End If
             Return GetExtendedTime(CInt(l_eta))
 

@@ -38,19 +38,19 @@ Public Class cls_ResultProcessor
     ''' example, offsets "5", "12", "9" give 1. Returns 0 when nothing is above 0. CInt throws on a
     ''' non-numeric offset.
     ''' </summary>
-    Public Function FoundMaxValue(ByRef oa_Found_PDs() As cls_PlagDesc) As Integer
+    Public Function FoundMaxIndex(ByRef oa_Found_PDs() As cls_PlagDesc) As Integer
         Dim l_MaxValue As Integer = 0
-        Dim l_Max As Integer = 0
+        Dim l_MaxIdx As Integer = 0
         Dim i As Integer = 0
         For i = 0 To oa_Found_PDs.Count - 1
             If oa_Found_PDs(i) IsNot Nothing Then
                 If l_MaxValue < CInt(oa_Found_PDs(i).s_this_offset) Then
                     l_MaxValue = CInt(oa_Found_PDs(i).s_this_offset)
-                    l_Max = i
+                    l_MaxIdx = i
                 End If
             End If
         Next
-        Return l_Max
+        Return l_MaxIdx
     End Function
 
     ''' <summary>

@@ -221,7 +221,7 @@ Public Class CoreServiceTests
 
     <Fact>
     Public Sub Tool_writing_much_to_its_error_stream_still_returns_its_output()
-        Dim t As Task(Of String) = Task.Run(Function() New cls_ConsoleManager().ExecuteAndReadOutput_Async("sh", "-c ""head -c 200000 /dev/zero >&2; echo done"""))
+        Dim t As Task(Of String) = Task.Run(Function() New cls_ConsoleManager().ExecuteAndReadOutput("sh", "-c ""head -c 200000 /dev/zero >&2; echo done"""))
         Assert.True(t.Wait(20000), "the read of the output never ended")
         Assert.Equal("done", t.Result.Trim())
     End Sub
