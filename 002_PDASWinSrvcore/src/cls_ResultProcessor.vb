@@ -38,19 +38,19 @@ Public Class cls_ResultProcessor
     ''' example, offsets "5", "12", "9" give 1. Returns 0 when nothing is above 0. CInt throws on a
     ''' non-numeric offset.
     ''' </summary>
-    Public Function FoundMaxValue(ByRef oa_Found_PDs() As cls_PlagDesc) As Integer
+    Public Function FoundMaxIndex(ByRef oa_Found_PDs() As cls_PlagDesc) As Integer
         Dim l_MaxValue As Integer = 0
-        Dim l_Max As Integer = 0
+        Dim l_MaxIdx As Integer = 0
         Dim i As Integer = 0
         For i = 0 To oa_Found_PDs.Count - 1
             If oa_Found_PDs(i) IsNot Nothing Then
                 If l_MaxValue < CInt(oa_Found_PDs(i).s_this_offset) Then
                     l_MaxValue = CInt(oa_Found_PDs(i).s_this_offset)
-                    l_Max = i
+                    l_MaxIdx = i
                 End If
             End If
         Next
-        Return l_Max
+        Return l_MaxIdx
     End Function
 
     ''' <summary>
@@ -93,9 +93,8 @@ Public Class cls_ResultProcessor
         ' For example, the title report.txt gives report.bin in the XML results folder.
         Dim s_fnp As String = gd.cls_PDAS_Settings.s_fp_xml_results & "\" & IO.Path.ChangeExtension(cls_iCurSDoc.s_Title, "bin")
         If fs_FileExists(s_fnp, False) = False Then Exit Sub
-        Dim cls_DSR_old As New cls_DocSearchResults
         Dim ocls_Serializer As New cls_Serializer
-        cls_DSR_old = ocls_Serializer._de_serialize_from_file(s_fnp)
+        Dim cls_DSR_old As cls_DocSearchResults = ocls_Serializer._de_serialize_from_file(s_fnp)
         If cls_DSR_old Is Nothing Then Exit Sub
         Dim l_cnt_old As Integer = cls_DSR_old.lst_SuspectedDocs.Count
         Dim l_cnt_new As Integer = cls_NewDSR.lst_SuspectedDocs.Count
