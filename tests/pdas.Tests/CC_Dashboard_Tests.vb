@@ -2,10 +2,10 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Issue 7's control-centre jobs, each started through its own control on frm_CC behind the check:
-''' capacity (J9), service status (J10, J19), service buttons (J11), queue view (J12), maintenance
-''' mode (J20), queue troubleshooting (J21), database commands (J22), the main log (J13); then the
-''' rules they rest on. Save settings (J34) ends the program: CC_Settings_Tests.
+''' The control centre's dashboard jobs, each started through its own control on frm_CC behind the check:
+''' capacity, service status, service buttons, queue view, maintenance mode, queue troubleshooting,
+''' database commands, the main log; then the rules they rest on. Save settings ends the program:
+''' CC_Settings_Tests.
 ''' </summary>
 Public Class CC_Dashboard_Tests
     Implements IDisposable
@@ -30,7 +30,7 @@ Public Class CC_Dashboard_Tests
 
     ''' <summary>Selecting tab 0 recounts: 3 of 1000 is under 1 %, shown as 1 % used (99 % free).</summary>
     <Fact>
-    Public Sub J9_Capacity_shows_stored_documents_against_the_tier()
+    Public Sub Capacity_shows_stored_documents_against_the_tier()
         Dim f As frm_CC = ShowCC()
         AddDocs(3)
         SqlRun("INSERT INTO _cindex_7 VALUES (7, 1, 0, 10), (107, 2, 0, 10)")
@@ -61,7 +61,7 @@ Public Class CC_Dashboard_Tests
     ''' (a new DB manager, gts(458)); one stopped goes offline on the services tab with gts(459).
     ''' </summary>
     <Fact>
-    Public Sub J10_Poll_shows_service_states_and_goes_online_and_offline()
+    Public Sub Poll_shows_service_states_and_goes_online_and_offline()
         Dim f As frm_CC = ShowCC(False)
         Assert.True(PumpUntil(Function() Boxes.Contains(gts(459)), 3000))
         Assert.Equal({"Stopped", Color.Red.Name}, {f.lbl_srv_status_apache.Text, f.lbl_srv_status_apache.ForeColor.Name})
@@ -86,7 +86,7 @@ Public Class CC_Dashboard_Tests
 
     ''' <summary>Stop, start and restart of each service change its state; the next poll shows it.</summary>
     <Fact>
-    Public Sub J11_Service_buttons_stop_start_and_restart_each_service()
+    Public Sub Service_buttons_stop_start_and_restart_each_service()
         Dim f As frm_CC = ShowCC()
         f.tc_ControlPanels.SelectedIndex = 2
         With gd.cls_PDAS_Settings
@@ -111,7 +111,7 @@ Public Class CC_Dashboard_Tests
     ''' counts searches and indexings, and shows the server's connection count.
     ''' </summary>
     <Fact>
-    Public Sub J12_Queue_rows_fill_the_grid_and_counts()
+    Public Sub Queue_rows_fill_the_grid_and_counts()
         Dim f As frm_CC = ShowCC()
         SqlRun("INSERT INTO _queue (s_doc_title, i_action_type, i_status, s_md5, d_dt_queued, s_ip, s_user_id) VALUES " &
                "(@p0, 1, 0, 'm1', '2024-05-06 07:08:09', '10.0.0.1', 'u1'), ('b.txt', 2, 1, 'm2', NOW(), '10.0.0.2', 'u2')", "a.txt")
@@ -152,7 +152,7 @@ Public Class CC_Dashboard_Tests
     ''' mirrors the flag back from the database.
     ''' </summary>
     <Fact>
-    Public Sub J20_Maintenance_mode_writes_variables_and_follows_the_database()
+    Public Sub Maintenance_mode_writes_variables_and_follows_the_database()
         Dim f As frm_CC = ShowCC()
         f.tc_ControlPanels.SelectedIndex = 2
         f.tb_Maintenance_Mode_message.Text = "Back at 5 o'clock"
@@ -167,7 +167,7 @@ Public Class CC_Dashboard_Tests
 
     ''' <summary>Clear the top document, truncate the queue, rebuild the index keys.</summary>
     <Fact>
-    Public Sub J21_Queue_troubleshooting_buttons()
+    Public Sub Queue_troubleshooting_buttons()
         Dim f As frm_CC = ShowCC()
         f.tc_ControlPanels.SelectedIndex = 2
         SqlRun("INSERT INTO _queue (s_doc_title) VALUES ('a'), ('b')")
@@ -196,7 +196,7 @@ Public Class CC_Dashboard_Tests
     ''' database (the storage folders' files, reports' .html only, and the tables).
     ''' </summary>
     <Fact>
-    Public Sub J22_Database_commands_delete_files_and_tables()
+    Public Sub Database_commands_delete_files_and_tables()
         Dim f As frm_CC = ShowCC()
         f.tc_ControlPanels.SelectedIndex = 2
         Dim st = gd.cls_PDAS_Settings
@@ -224,7 +224,7 @@ Public Class CC_Dashboard_Tests
 
     ''' <summary>The main log goes to the notepad stand-in.</summary>
     <Fact>
-    Public Sub J13_Open_main_log_hands_it_to_notepad()
+    Public Sub Open_main_log_hands_it_to_notepad()
         Dim f As frm_CC = ShowCC()
         f.cb_open_main_log.PerformClick()
         Dim s_log As String = Path.Combine(s_dir, "stubs.log")

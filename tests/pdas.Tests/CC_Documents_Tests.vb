@@ -2,9 +2,9 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' The document jobs of the control centre behind the check: fast import (J25, J26), search and
-''' paging (J23, J24, J32), open / export / delete (J28-J31), database export (J33) and the text
-''' extraction test (J27), each started through its own control.
+''' The document jobs of the control centre behind the check: fast import, search and paging,
+''' open / export / delete, database export and the text extraction test, each started through its
+''' own control.
 ''' </summary>
 Public Class CC_Documents_Tests
     Implements IDisposable

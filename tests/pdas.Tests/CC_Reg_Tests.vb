@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' The registration and subscription jobs behind the check (J15-J18) and the update notice (J36).
+''' The registration and subscription jobs behind the check and the update notice.
 ''' The licence client is the stand-in, which refuses every activation.
 ''' </summary>
 Public Class CC_Reg_Tests

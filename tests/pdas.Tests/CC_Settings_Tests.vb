@@ -2,13 +2,13 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' J34, save settings: the limits go to _variables and pdas_settings.xml, then on OK to the restart
+''' Save settings: the limits go to _variables and pdas_settings.xml, then on OK to the restart
 ''' question the restart command goes to cmd and the kill timer ends the program (run in a child).
 ''' </summary>
 Public Class CC_Settings_Tests
 
     <Fact>
-    Public Sub J34_Save_settings_writes_limits_restarts_and_ends_on_OK()
+    Public Sub Save_settings_writes_limits_restarts_and_ends_on_OK()
         Dim s_dir As String = NewSettingsFolder(TestDb.CreateFresh())
         Dim r As Tuple(Of Integer, String) = ChildRun(GetType(CC_Settings_Tests).FullName & "." & NameOf(Save_settings_until_End), s_dir)
         Assert.True(r.Item1 = 0 AndAlso Not r.Item2.Contains("Total:"), r.Item2)

@@ -4,8 +4,8 @@ Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
-''' The control centre's tray and instance jobs behind the check: the tray (J4, J5, J7, J8), the
-''' desktop client (J6), the silent start (J2), the second start (J3) and KillAll (J37).
+''' The control centre's tray and instance jobs behind the check: the tray, the desktop client, the
+''' silent start, the second start and KillAll.
 ''' </summary>
 Public Class CC_Tray_Tests
     Inherits CC_JobTests
@@ -86,7 +86,7 @@ Public Class CC_Tray_Tests
     End Sub
 
     ''' <summary>
-    ''' J3, the running centre's half: the flag a second start leaves (do_maximize, VB SaveSetting) brings
+    ''' A second start, the running centre's half: the flag a second start leaves (do_maximize, VB SaveSetting) brings
     ''' the centre back from the tray and is reset. Not reached here: the second start's own half (stage
     ''' 2 finding the earlier copy: Mono names every other Mono process after the runtime, mono-sgen, so
     ''' GetProcessesByName finds none) and the maximising (Xvfb has no window manager to maximise).

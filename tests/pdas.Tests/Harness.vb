@@ -171,7 +171,7 @@ Public Class MsgBoxAnswerer
 End Class
 
 ''' <summary>
-''' The control centre behind the check (issue 7's tests): ShowCC shows frm_CC's default instance as the
+''' The control centre behind the check (for the tests of its jobs): ShowCC shows frm_CC's default instance as the
 ''' splash does; CloseCC stops its timers and the tray animation and disposes it. SqlRun works on the test
 ''' database from outside the program.
 ''' </summary>

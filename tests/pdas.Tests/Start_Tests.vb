@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' J1, the start: the splash reads the settings and strings, starts the log, asks the licence client
+''' The start: the splash reads the settings and strings, starts the log, asks the licence client
 ''' (the stand-in, which refuses), opens the support page, shows the refusal and ends on OK.
 ''' </summary>
 Public Class Start_Tests
