@@ -37,7 +37,7 @@ Public Class Schema_Tests
         Dim m As cls_MySQL = db.dbm.cls_MySQL_mgmt
         m.sql_ExecuteNonQuery("INSERT INTO _queue (s_doc_title, i_action_type, s_md5, s_ip, s_user_id) VALUES ('q.txt', 2, 'mq', '5.6.7.8', 'uq')")
         m.sql_ExecuteNonQuery("INSERT INTO _documents_indexed (s_doc_title, s_md5, s_ip, s_user_id) VALUES ('d.txt', 'md', '9.9.9.9', 'ud')")
-        ' frm_CC.2.vb:43-53 and cls_DocManager.2.vb:391-402
+        ' frm_CC.StatusAndButtons.vb:43-53 and cls_DocManager.2.vb:391-402
         Using r = New MySql.Data.MySqlClient.MySqlCommand("SELECT * FROM _queue WHERE s_md5 = 'mq'", m.obj_MySqlConnection).ExecuteReader()
             Assert.True(r.Read())
             Assert.Equal(New Object() {"q.txt", 2, 0, "mq", "5.6.7.8", "uq"}, {r(1), CInt(r(3)), CInt(r(4)), r(6), r(8), r(9)})

@@ -27,7 +27,7 @@ Public Class cls_pdas_DB_manager_Tests
     <Fact>
     Public Sub Maintenance_mode_on_and_off_as_the_control_centre_reads_it()
         dbm._set_maint_mode(True, "import running")
-        ' frm_CC.2.vb:16
+        ' frm_CC.StatusAndButtons.vb:16
         Assert.Equal("true", dbm.cls_MySQL_mgmt.sql_ExecuteScalar("SELECT s_value FROM _variables WHERE s_name = 'b_maint_mode'").ToString)
         Assert.Equal("import running", dbm._dbm_get_SettingsValueByName("s_maint_msg"))
         dbm._set_maint_mode(False, "")
