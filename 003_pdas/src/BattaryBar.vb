@@ -17,12 +17,12 @@ Public Class BattaryBar
     End Sub
     Private Sub pb_Battery_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pb_Battery.Paint
         Try
-            Dim l_AppP As Double
+            Dim d_BarHeight As Double
             ' Percent maps to a 0-75 height with the bottom fixed at y=83. For example, 60% gives
             ' 45, drawn from y=38 to 83.
-            l_AppP = (l_CurPer * 75) / 100
-            If l_AppP <= 0 Then
-                l_AppP = 1
+            d_BarHeight = (l_CurPer * 75) / 100
+            If d_BarHeight <= 0 Then
+                d_BarHeight = 1
             End If
             ' Ranges overlap and later checks win, so exactly 50 is yellow and exactly 80 is red.
             If l_CurPer <= i_YellowZone Then
@@ -43,7 +43,7 @@ Public Class BattaryBar
             Dim p2 As New Point(0, 0)
             Dim pBr As New Drawing2D.LinearGradientBrush(p1, p2, Color.Lime, Color.Yellow)
             pBr.InterpolationColors = cBlend
-            Dim ra As New Rectangle(3, CInt(83 - l_AppP), 30, CInt(l_AppP))
+            Dim ra As New Rectangle(3, CInt(83 - d_BarHeight), 30, CInt(d_BarHeight))
             e.Graphics.FillRectangle(pBr, ra)
         Catch ex As Exception
             Debug.Print("error in: Private Sub pb_Battery_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pb_Battery.Paint")

@@ -67,15 +67,9 @@ Public Class cls_DocManager
     ''' than gd.cls_DBM.
     ''' </summary>
     Private Sub bw_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bw.DoWork
-        Dim cls_mysql As New cls_pdas_shared.cls_MySQL
-        Dim cls_DL As New cls_Document
         Dim cls_dbm As New pdas_DB_manager.cls_pdas_DB_manager(gd.cls_PDAS_Settings)
         cls_dbm._dbm_init_MySQL()
         Dim i_max_threads As Integer = 100
-        Dim b_Skip_small_files As Boolean = False
-        Dim s_exclusions_regexp As String = ""
-        Dim i_max_pages_per_document As Integer = 4
-        Dim i_max_words_per_page_for_full_indexing As Integer = 5
 
         cls_Indexer2._internal_load_folder(e.Argument.ToString, cls_dbm,
                                            i_max_threads, gd.cls_PDAS_Settings)
@@ -266,7 +260,7 @@ Public Class cls_DocManager
     End Sub
 
     Private b_UseLimiting As Boolean = True
-    Private i_LastSelectedDocID As Integer = 0
+    Private i_NextPageFirstRow As Integer = 0
     Private i_FirstRow As Integer = 0
     Private i_ShowRows As Integer = 0
 
@@ -316,16 +310,16 @@ Public Class cls_DocManager
                     Case SearchDirection._FromStart
                         i_FirstRow = 0
                     Case SearchDirection._Next
-                        i_FirstRow = i_LastSelectedDocID
+                        i_FirstRow = i_NextPageFirstRow
                     Case SearchDirection._Previous
-                        ' i_LastSelectedDocID already points past the page on screen, so going
+                        ' i_NextPageFirstRow already points past the page on screen, so going
                         ' back needs two page sizes. For example, with 50 rows showing offsets 50
                         ' to 99 it is 100, and 100 - 100 = 0 gives the first page.
-                        i_FirstRow = i_LastSelectedDocID - (i_ShowRows * 2)
+                        i_FirstRow = i_NextPageFirstRow - (i_ShowRows * 2)
                 End Select
                 ' This holds the row offset of the next page (first row + page size), not a
                 ' document id.
-                i_LastSelectedDocID = i_FirstRow + i_ShowRows
+                i_NextPageFirstRow = i_FirstRow + i_ShowRows
                 If b_UseLimiting Then
                     i_ShowRows = CInt(frm_CC.cb_ShowRcordsMax.Text)
                     ' MySQL LIMIT offset,count.
@@ -343,7 +337,7 @@ Public Class cls_DocManager
                         Else
                             .cb_Previous.Enabled = True
                         End If
-                        If Not i_LastSelectedDocID >= i_SourcesCount Then
+                        If Not i_NextPageFirstRow >= i_SourcesCount Then
                             .cb_Next.Enabled = True
                         Else
                             .cb_Next.Enabled = False
@@ -376,9 +370,6 @@ NoRecordsFound:
         Dim myReader As MySqlDataReader = Nothing
         Try
             Dim cmd As New MySqlCommand(sql)
-            Dim doc_title As String = ""
-            Dim counter As Integer = 0
-            Dim txt As String = ""
 
             ' The list holds only the rows of this query.
             lst_Docs.Clear()
@@ -390,10 +381,6 @@ NoRecordsFound:
 
             While myReader.Read()
                 Dim doc As cls_Document
-                Dim i_rows_to_process_at_once As Integer
-                If counter > lst_Docs.Count Then
-                    i_rows_to_process_at_once = lst_Docs.Count
-                End If
 
                 doc = New cls_Document()
                 With doc
@@ -411,7 +398,6 @@ NoRecordsFound:
                     End If
 
                 End With
-                counter += 1
                 lst_Docs.Add(doc)
 
             End While
@@ -461,7 +447,6 @@ NoRecordsFound:
                 Dim data(6) As String
                 For counter As Integer = 0 To lst_SelectedSourceDocs.Count - 1
                     With frm_CC.lv_SearchedDocs
-                        data(0) = CStr(lst_SelectedSourceDocs(counter).l_doc_db_suspected_documents_ID)
                         data(0) = CStr(lst_SelectedSourceDocs(counter).pen_DocStatus)
                         data(1) = lst_SelectedSourceDocs(counter).s_Title
                         data(2) = lst_SelectedSourceDocs(counter).d_DateAdded.ToString

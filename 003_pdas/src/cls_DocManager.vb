@@ -19,7 +19,7 @@ Public Class cls_DocManager
 
 
     ''' <summary>
-    ''' _Next and _Previous page relative to the offset kept in i_LastSelectedDocID. _FromStart
+    ''' _Next and _Previous page relative to the offset kept in i_NextPageFirstRow. _FromStart
     ''' resets it to 0.
     ''' </summary>
     Enum SearchDirection
@@ -319,7 +319,7 @@ Public Class cls_DocManager
     Dim b_UseLimiting As Boolean = True
 
 
-    Dim i_LastSelectedDocID As Integer = 0
+    Dim i_NextPageFirstRow As Integer = 0
 
 
     Dim i_FirstRow As Integer = 0
@@ -371,17 +371,17 @@ Public Class cls_DocManager
                         i_FirstRow = 0
 
                     Case SearchDirection._Next
-                        ' i_LastSelectedDocID holds a row offset, not a document id. For example,
+                        ' i_NextPageFirstRow holds a row offset, not a document id. For example,
                         ' with 50 rows per page, the first page sets it to 50. Next uses offset 50
                         ' and stores 100. Previous then uses 100 - 2*50 = 0.
-                        i_FirstRow = i_LastSelectedDocID
+                        i_FirstRow = i_NextPageFirstRow
 
                     Case SearchDirection._Previous
-                        i_FirstRow = i_LastSelectedDocID - (i_ShowRows * 2)
+                        i_FirstRow = i_NextPageFirstRow - (i_ShowRows * 2)
 
                 End Select
 
-                i_LastSelectedDocID = i_FirstRow + i_ShowRows
+                i_NextPageFirstRow = i_FirstRow + i_ShowRows
 
                 If b_UseLimiting Then
                     i_ShowRows = CInt(frm_CC.cb_ShowRcordsMax.Text)
@@ -403,7 +403,7 @@ Public Class cls_DocManager
                             .cb_Previous.Enabled = True
                         End If
 
-                        If i_LastSelectedDocID >= l_RowCount Then
+                        If i_NextPageFirstRow >= l_RowCount Then
                             .cb_Next.Enabled = False
                         Else
                             .cb_Next.Enabled = True

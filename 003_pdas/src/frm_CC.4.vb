@@ -441,7 +441,7 @@ Partial Public Class frm_CC
         gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Previous)
     End Sub
 
-    Private Sub tp2_DatabaseControl_Click(sender As Object, e As EventArgs) Handles tp3_DB_Services_Control.Click
+    Private Sub tp3_DB_Services_Control_Click(sender As Object, e As EventArgs) Handles tp3_DB_Services_Control.Click
         Me.gb_DatabaseCommands.Enabled = True
     End Sub
 

@@ -107,7 +107,7 @@ Partial Public Class frm_CC
         Me.cb_srv_restart_mysql.Enabled = True
     End Sub
 
-    Private Sub ShutDownPDASToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
+    Private Sub mi_ShutDownPDAS_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
         Try
             b_KillAll = True
             ' Disposing the tray icon before exiting removes it at once instead of leaving it in

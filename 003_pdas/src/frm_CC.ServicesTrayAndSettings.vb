@@ -150,7 +150,7 @@ Partial Public Class frm_CC
         End Try
     End Sub
 
-    Private Sub ShutDownPDASToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
+    Private Sub mi_ShutDownPDAS_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
         Try
             b_KillAll = True
             ' The tray icon is disposed before exiting so it does not linger in the notification

@@ -60,14 +60,14 @@ Partial Public Class frm_CC
             ' other command runs on the shared connection.
             MySqlCon_Data.Close()
 
-            Dim new_shaot_hash As Int32 = _get_queue_snapshot_hash(lst_new)
+            Dim i_new_snapshot_hash As Int32 = _get_queue_snapshot_hash(lst_new)
 
             ' The grid is rebuilt only when the snapshot hash changes. The hash covers only ID,
             ' status and title, so a change to MD5, date, IP or user id alone does not trigger a
             ' redraw.
-            If i_hash_DocsInQueue <> new_shaot_hash Then
+            If i_hash_DocsInQueue <> i_new_snapshot_hash Then
                 lst_DocsInQueue = lst_new
-                i_hash_DocsInQueue = new_shaot_hash
+                i_hash_DocsInQueue = i_new_snapshot_hash
                 _display_updated_queue(lst_DocsInQueue)
                 If lst_DocsInQueue.Count > 0 Then
                     ' The incoming-file animation runs only on a change that leaves the queue
@@ -142,8 +142,8 @@ Partial Public Class frm_CC
     ''' Same role check as _CheckIfIsAdmin, but without any message to the user.
     ''' </summary>
     Friend Function IsRunAsAdmin() As Boolean
-        Dim windowsIdentity As New System.Security.Principal.WindowsPrincipal(System.Security.Principal.WindowsIdentity.GetCurrent())
-        Return windowsIdentity.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
+        Dim principal As New System.Security.Principal.WindowsPrincipal(System.Security.Principal.WindowsIdentity.GetCurrent())
+        Return principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator)
 
     End Function
 
@@ -292,8 +292,8 @@ Partial Public Class frm_CC
 #Region "save settings file"
     Private Sub _settings_save()
         Try
-            Dim OBJ As New ep_cls_pdas_Settings.cls_pdas_SettingsManager
-            OBJ._GlobalSettings_Write(cls_PDAS_Settings)
+            Dim o_settings_mgr As New ep_cls_pdas_Settings.cls_pdas_SettingsManager
+            o_settings_mgr._GlobalSettings_Write(cls_PDAS_Settings)
             MsgBox(gts(129), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, gts(99)) 'Settings have been saved successfully
         Catch ex As Exception
             lex(ex)
@@ -420,7 +420,7 @@ Partial Public Class frm_CC
     Private Sub cb_Previous_Click(sender As Object, e As EventArgs) Handles cb_Previous.Click
         gd.cls_DocManager.SearchDocs(cls_DocManager.SearchDirection._Previous)
     End Sub
-    Private Sub tp2_DatabaseControl_Click(sender As Object, e As EventArgs) Handles tp3_DB_Services_Control.Click
+    Private Sub tp3_DB_Services_Control_Click(sender As Object, e As EventArgs) Handles tp3_DB_Services_Control.Click
         gb_DatabaseCommands.Enabled = True
 
     End Sub
@@ -435,7 +435,7 @@ Partial Public Class frm_CC
         frm_ProcessIndicatior._Activate("")
         Dim s_sql As String
         Try
-            Dim i_new_state As Integer = 2
+            Dim i_new_state As Integer = cls_pdas_shared.SharedEnums.pen_DocStatus.ready_to_insert
             ' MySQL UPDATE with ORDER BY id LIMIT 1 marks only the lowest-id row not already at
             ' status 2; rows are marked, not deleted.
             s_sql = "UPDATE _queue SET i_status = " & CStr(i_new_state) & " WHERE i_status != " & CStr(i_new_state) & " ORDER BY id LIMIT 1"
@@ -451,7 +451,6 @@ Partial Public Class frm_CC
         frm_ProcessIndicatior._Activate("")
         Dim s_sql As String
         Try
-            Dim i_new_state As Integer = 2
             ' TRUNCATE removes every row, including those already marked 2. In MySQL it also
             ' resets the auto-increment counter and cannot be rolled back.
             s_sql = "TRUNCATE _queue"
@@ -575,7 +574,6 @@ Partial Public Class frm_CC
     Private Sub cb_db_mgmt_CleanMainQueue_Click(sender As Object, e As EventArgs) Handles cb_db_mgmt_CleanMainQueue.Click
         frm_ProcessIndicatior._Activate("")
         cls_DBM._dbm_truncate_queue()
-        Dim docssm As New cls_file_StorageManager
         MsgBox(gts(124), MsgBoxStyle.Information, gts(99))
         frm_ProcessIndicatior._Deactivate()
     End Sub

@@ -99,8 +99,8 @@ Partial Public Class frm_CC
             l("main config: " + s_main_config_file)
 
             If fs_FileExists(s_main_config_file, False) Then
-                Dim STARTupdater As New cls_pdas_SettingsManager
-                STARTupdater._GlobalSettings_Read(cls_PDAS_Settings)
+                Dim o_settings_mgr As New cls_pdas_SettingsManager
+                o_settings_mgr._GlobalSettings_Read(cls_PDAS_Settings)
             Else
                 l("main config does not exist! Please reinstall the program!")
                 Exit Sub

@@ -35,7 +35,6 @@ Module gd
         Try
             cls_DBM = New pdas_DB_manager.cls_pdas_DB_manager(gd.cls_PDAS_Settings)
             If (Not cls_DBM.cls_MySQL_mgmt.database_connect(gd.cls_PDAS_Settings.s_DB_connection_string)) Then
-                Dim ex_Failure As New Exception("Failed to connect to MySQL DB!")
                 Return False
             End If
             cls_DBM.cls_MySQL_indexer.database_connect(gd.cls_PDAS_Settings.s_DB_connection_string)

@@ -41,8 +41,7 @@ Module gd
             ' thread; it does not yield or sleep for a fixed time.
             System.Threading.Thread.SpinWait(100)
             If (cls_DBM.cls_MySQL_mgmt.database_connect(cls_PDAS_Settings.s_DB_connection_string) = False) Then
-                Dim myEx As New Exception("Failed to connect to MySQL DB!")
-                Throw myEx
+                Throw New Exception("Failed to connect to MySQL DB!")
             End If
             ' Only the management connection's result decides failure; the return values of the
             ' searcher and indexer connects are not checked.
@@ -65,7 +64,6 @@ Module gd
             ' When the management connection fails, False is returned before the indexer and
             ' searcher are connected.
             If (cls_DBM.cls_MySQL_mgmt.database_connect(cls_PDAS_Settings.s_DB_connection_string) = False) Then
-                Dim myEx As New Exception("Failed to connect to MySQL DB!")
                 Return False
             End If
             cls_DBM.cls_MySQL_indexer.database_connect(cls_PDAS_Settings.s_DB_connection_string)

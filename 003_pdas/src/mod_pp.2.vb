@@ -1,9 +1,9 @@
 Module mod_pp
     ''' <summary>
     ''' Each string gets a length header right-aligned in 10 characters. For example, {"ab","xyz"}
-    ''' packs to "         2ab         3xyz". GP reverses this.
+    ''' packs to "         2ab         3xyz". GetParams reverses this.
     ''' </summary>
-    Public Function PP(ByRef sa_Ps() As String) As String
+    Public Function PackParams(ByRef sa_Ps() As String) As String
         Try
             Dim i As Integer = 0
             Dim s As String = ""
@@ -16,14 +16,14 @@ Module mod_pp
                 s_str_val = s_str_sing & sa_Ps(i)
                 s = s & s_str_val
             Next
-            PP = s
+            PackParams = s
         Catch ex As Exception
             lex(ex)
-            PP = ""
+            PackParams = ""
         End Try
     End Function
 
-    Public Function GP(ByVal Data As String, ByRef sa_Ps() As String) As Integer
+    Public Function GetParams(ByVal Data As String, ByRef sa_Ps() As String) As Integer
         Try
             Dim i As Integer = 0
             Dim s, s_val As String

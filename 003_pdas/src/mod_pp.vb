@@ -1,5 +1,5 @@
 Module mod_pp
-    Public Function PP(ByRef sa_Ps() As String) As String
+    Public Function PackParams(ByRef sa_Ps() As String) As String
         Try
             Dim l_ctr As Integer = 0
             Dim s_size As String = ""
@@ -20,10 +20,10 @@ Module mod_pp
     End Function
 
     ''' <summary>
-    ''' Reverses PP. sa_Ps ends with one extra empty element beyond the parsed values, and the
+    ''' Reverses PackParams. sa_Ps ends with one extra empty element beyond the parsed values, and the
     ''' Integer result is always 0.
     ''' </summary>
-    Public Function GP(ByVal Data As String, ByRef sa_Ps() As String) As Integer
+    Public Function GetParams(ByVal Data As String, ByRef sa_Ps() As String) As Integer
         Try
             Dim paso As Integer = 0
             Dim size As String = ""

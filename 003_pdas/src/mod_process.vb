@@ -7,10 +7,6 @@ Module mod_process
 
             For i = 0 To Procesos.Length - 1
                 p = Procesos(i)
-                Dim aaa(2) As String
-
-                aaa(0) = p.ProcessName
-
                 If LCase(p.ProcessName) = LCase(s_PName) Then
                     IsProcessActive = True
                     Exit Function
@@ -33,10 +29,6 @@ Module mod_process
 
             For i = 0 To Procesos.Length - 1
                 p = Procesos(i)
-                Dim aaa(2) As String
-
-                aaa(0) = p.ProcessName
-
                 If LCase(p.ProcessName) = LCase(s_PName) Then
                     p.Kill()
                 End If
