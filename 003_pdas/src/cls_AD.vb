@@ -201,7 +201,6 @@ Public Class cls_AD
     ''' </summary>
     Private Sub ProcessDownload(ByVal o_BW As Object)
         Try
-            Dim bufferBytes(1023) As Byte
 
             ' The labels split three paths: pDF writes the body to s_vFnp, pDLX decodes it to
             ' text, and pDone marks success.
@@ -216,8 +215,7 @@ Public Class cls_AD
             If s_iCookie <> "" Then my_http.Headers.Set(HttpRequestHeader.Cookie, s_iCookie)
 
             ''cerate ua
-            Dim s_ua = "rua"
-            my_http.UserAgent = s_ua
+            my_http.UserAgent = "rua"
             my_http.AllowAutoRedirect = True
 
             my_http.Headers.Add(HttpRequestHeader.AcceptCharset, "utf8")
@@ -253,8 +251,7 @@ pDF:        Dim my_http_2 As HttpWebRequest = CType(WebRequest.Create(s_vUrl), H
             my_http_2.Timeout = 10 * 1000
             If cls_iProxyDetails.b_UseProxy = True Then my_http_2.Proxy = GetProxy()
 
-            Dim s_ua2 = "rua"
-            my_http_2.UserAgent = s_ua2
+            my_http_2.UserAgent = "rua"
 
             Using vCX As HttpWebResponse = CType(my_http_2.GetResponse, HttpWebResponse)
                 Dim vBR As New BinaryReader(vCX.GetResponseStream)
@@ -303,8 +300,7 @@ pDLX:       Dim obj_Encoding As Encoding = Nothing
             End If
 
             ' Entities such as &amp; become characters; tags remain in s_Data.
-            Dim htmlCode As String = System.Web.HttpUtility.HtmlDecode(obj_Encoding.GetString(bytes))
-            s_Data = htmlCode
+            s_Data = System.Web.HttpUtility.HtmlDecode(obj_Encoding.GetString(bytes))
 
 pDone:      b_bw_Success = True
             cls_ADR.s_ReasonDesc = "ok"

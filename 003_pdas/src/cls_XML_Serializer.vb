@@ -13,7 +13,6 @@ Public Class cls_XML_Serializer
         Try
             '--------- Create a new XmlSerializer instance, specifying the type of object to serialize.
             Dim xmlSerial As New XmlSerializer(obj_Object.GetType())
-            Dim res As String = ""
 
             '--------- Create a new MemoryStream
             Dim memStream As MemoryStream = New MemoryStream()
@@ -29,8 +28,7 @@ Public Class cls_XML_Serializer
             Dim utfString As New Text.UTF8Encoding
             ' The UTF-8 writer emits a BOM that GetString keeps as a leading U+FEFF; Substring(1)
             ' drops it.
-            res = utfString.GetString(memStream.ToArray()).Substring(1)
-            Return res
+            Return utfString.GetString(memStream.ToArray()).Substring(1)
         Catch ex As Exception
             lex(ex)
             Return Nothing

@@ -165,10 +165,10 @@ Public Class frm_DB_export
         End Try
     End Sub
 
-    Private Sub _export_controls_set_state(b_is_active As Boolean)
+    Private Sub _export_controls_set_state(b_is_idle As Boolean)
         ' Start and Abort are never enabled together.
-        Me.cb_Abort.Enabled = Not b_is_active
-        Me.cb_Start.Enabled = b_is_active
+        Me.cb_Abort.Enabled = Not b_is_idle
+        Me.cb_Start.Enabled = b_is_idle
     End Sub
 
     Public Sub _choose_export_folder()

@@ -249,9 +249,9 @@ Public Class frm_DB_export
     ''' <summary>
     ''' True is the idle state: Start is enabled and Abort is disabled.
     ''' </summary>
-    Private Sub _export_controls_set_state(ByVal b_is_active As Boolean)
+    Private Sub _export_controls_set_state(ByVal b_is_idle As Boolean)
 
-        If b_is_active Then
+        If b_is_idle Then
             Me.cb_Abort.Enabled = False
             Me.cb_Start.Enabled = True
         Else

@@ -250,12 +250,11 @@ Public Class frm_FastImportWizard
         Try
             Dim lfbd As New Ookii.Dialogs.VistaFolderBrowserDialog
             With lfbd
-                Dim is_df As String = ""
-                is_df = tb_FastImportFolder.Text
+                Dim s_start_folder As String = tb_FastImportFolder.Text
                 ' Only an existing folder is preselected; otherwise the dialog opens at its
                 ' default location.
-                If FolderExists(is_df) Then
-                    .SelectedPath = is_df
+                If FolderExists(s_start_folder) Then
+                    .SelectedPath = s_start_folder
                 End If
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     tb_FastImportFolder.Text = .SelectedPath
@@ -268,9 +267,6 @@ Public Class frm_FastImportWizard
 
     Public Sub _init()
         Try
-            Dim s_test_fi_fp As String = Environment.GetFolderPath(
-                            Environment.SpecialFolder.ApplicationData) &
-                            "\Plagiarism Detector\te_test_files"
             tb_FastImportFolder.Text = cls_PDAS_Settings.s_FastImportLastUsedFolder
 
         Catch ex As Exception
@@ -334,7 +330,7 @@ Public Class frm_FastImportWizard
         ' Force the GUI to update before the time consuming processing begins
         Application.DoEvents()
         ' Every status message is also appended to the log with the current time.
-        fil(Now.ToString & " " & s)
+        fi_log(Now.ToString & " " & s)
     End Sub
 
     Private Sub _copy_failed_files_to_folder()

@@ -94,10 +94,10 @@ Module gd
         ' -> "1.234.567".
         Return Replace(Format(l_Value, "###,###,###,###,###"), " ", ".")
     End Function
-    Public Sub fil(s_Data As String)
+    Public Sub fi_log(s_Data As String)
         ' This is a stack, so the newest entry is read first.
         gd.cls_DocManager.stk_FE_Log.Push(s_Data)
-    End Sub 'fil
+    End Sub 'fi_log
     ''' <summary>
     ''' Reads from HKEY_USERS\.DEFAULT, so the value is the same whichever account runs the server.
     ''' Returns "" when the value or the key is missing; a missing key is also logged.

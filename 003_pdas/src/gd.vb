@@ -103,7 +103,7 @@ Module gd
     ''' <summary>
     ''' Entries go onto a stack, so the newest entry is the first one popped.
     ''' </summary>
-    Public Sub fil(s_Data As String)
+    Public Sub fi_log(s_Data As String)
         cls_DocManager.stk_FE_Log.Push(s_Data)
     End Sub
 

@@ -50,13 +50,11 @@ Module mod_Localization
     Public Function ReadMatrix(ByVal s_fn As String) As String
         Try
             Dim ioRes As cls_IOResult
-            Dim s_res_buf As String = ""
             ioRes = fs.fts(fs.fs_Trace2App("settings\localizations\" & _
                                            CLng(gd.cls_PDAS_Settings.pen_UI_Language).ToString & _
                                            "\report_matrix\" & s_fn), False, False, False)
             If ioRes.b_Error = False Then
-                s_res_buf = ioRes.s_Buf
-                Return s_res_buf
+                Return ioRes.s_Buf
             Else
                 lex(ioRes.ErEx)
                 Return ""

@@ -6,8 +6,7 @@ Module mod_TimeConversions
     Public Function GetExtendedTime(ByVal l_Seconds As Integer) As String
         Try
             Dim sample As New TimeSpan(0, 0, l_Seconds)
-            Dim s_human_readable As String = FormatTimeSpan(sample, True)
-            Return s_human_readable
+            Return FormatTimeSpan(sample, True)
         Catch ex As Exception
             lex(ex)
             Return "n/a"
