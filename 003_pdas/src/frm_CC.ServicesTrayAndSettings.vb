@@ -25,7 +25,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._stop_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_stop_apache.Enabled = True
     End Sub
@@ -43,7 +43,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._restart_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_restart_apache.Enabled = True
     End Sub
@@ -60,7 +60,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._start_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_start_mysql.Enabled = True
     End Sub
@@ -77,7 +77,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._stop_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
 
         cb_srv_stop_mysql.Enabled = True
@@ -96,7 +96,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._restart_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
 
         cb_srv_restart_mysql.Enabled = True

@@ -606,7 +606,7 @@ Partial Public Class frm_CC
             Dim sm As New cls_ServiceManager
             sm._start_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
         End Try
         ' Re-enabled after the Try block so the button comes back even when starting the service
         ' throws.
@@ -626,7 +626,7 @@ Partial Public Class frm_CC
             Dim sm As New cls_ServiceManager
             sm._stop_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
 
         End Try
         Me.cb_srv_stop_pdas_core.Enabled = True
@@ -643,7 +643,7 @@ Partial Public Class frm_CC
             Dim sm As New cls_ServiceManager
             sm._restart_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
 
         End Try
         Me.cb_srv_restart_pdas_core.Enabled = True
@@ -659,7 +659,7 @@ Partial Public Class frm_CC
             Dim sm As New cls_ServiceManager
             sm._start_service(cls_PDAS_Settings.s_PDAS_serviceTitle_Apache)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))          '"Service Manager"
         End Try
         Me.cb_srv_start_apache.Enabled = True
     End Sub
