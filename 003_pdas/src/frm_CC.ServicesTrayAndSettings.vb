@@ -25,7 +25,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._stop_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_stop_apache.Enabled = True
     End Sub
@@ -43,7 +43,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._restart_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_restart_apache.Enabled = True
     End Sub
@@ -60,7 +60,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._start_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         cb_srv_start_mysql.Enabled = True
     End Sub
@@ -77,7 +77,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._stop_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
 
         cb_srv_stop_mysql.Enabled = True
@@ -96,7 +96,7 @@ Partial Public Class frm_CC
             Dim o_svc_mgr As New cls_ServiceManager()
             Call o_svc_mgr._restart_service(s_service_title)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
 
         cb_srv_restart_mysql.Enabled = True
@@ -150,7 +150,7 @@ Partial Public Class frm_CC
         End Try
     End Sub
 
-    Private Sub ShutDownPDASToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
+    Private Sub mi_ShutDownPDAS_Click(sender As System.Object, e As System.EventArgs) Handles mi_ShutDownPDAS.Click
         Try
             b_KillAll = True
             ' The tray icon is disposed before exiting so it does not linger in the notification
