@@ -149,15 +149,15 @@ Partial Public Class frm_CC
                     Case SharedEnums.pen_DocAction.index : Me.i_q_size_index += 1
                 End Select
                 'doc title
-                row(2) = CType(doc.s_Title, String)
+                row(2) = doc.s_Title
                 'md5
-                row(3) = CType(doc.s_MD5, String)
+                row(3) = doc.s_MD5
                 'date added
-                row(4) = CType(doc.d_DateAdded.ToString, String)
+                row(4) = doc.d_DateAdded.ToString
                 'user ip
-                row(5) = CType(doc.s_user_ip, String)
+                row(5) = doc.s_user_ip
                 'user id
-                row(6) = CType(doc.s_user_id, String)
+                row(6) = doc.s_user_id
                 Dim s_obj_id As String = CStr(doc.l_doc_db_queue_ID)
                 .lg_row_add(s_obj_id, 0, row) '0=add on Top , 1=queue(on bottom) 
             Next
@@ -629,7 +629,7 @@ Partial Public Class frm_CC
             Dim obj_service_mngr As New cls_ServiceManager
             obj_service_mngr._start_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_start_pdas_core.Enabled = True
     End Sub
@@ -646,7 +646,7 @@ Partial Public Class frm_CC
             Dim obj_service_mngr As New cls_ServiceManager
             obj_service_mngr._stop_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_stop_pdas_core.Enabled = True
     End Sub
@@ -662,7 +662,7 @@ Partial Public Class frm_CC
             Dim obj_service_mngr As New cls_ServiceManager
             obj_service_mngr._restart_service(cls_PDAS_Settings.s_PDAS_serviceTitle_ProcessingCore)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_restart_pdas_core.Enabled = True
     End Sub

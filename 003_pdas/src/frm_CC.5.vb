@@ -15,7 +15,7 @@ Partial Public Class frm_CC
 
             cls_SM._start_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
 
         ' Re-enabled after the Try block so the button is usable again even when the service call
@@ -34,7 +34,7 @@ Partial Public Class frm_CC
 
             cls_SM._stop_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_stop_apache.Enabled = True
 
@@ -52,7 +52,7 @@ Partial Public Class frm_CC
             Dim s_des As String = ""
             cls_SM._restart_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_restart_apache.Enabled = True
     End Sub
@@ -67,7 +67,7 @@ Partial Public Class frm_CC
 
             cls_SM._start_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_start_mysql.Enabled = True
     End Sub
@@ -84,7 +84,7 @@ Partial Public Class frm_CC
 
             cls_SM._stop_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_stop_mysql.Enabled = True
 
@@ -102,7 +102,7 @@ Partial Public Class frm_CC
 
             cls_SM._restart_service(s_name)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString(), MsgBoxStyle.Critical, gts(106))
+            MsgBox(ex.Message, MsgBoxStyle.Critical, gts(106))
         End Try
         Me.cb_srv_restart_mysql.Enabled = True
     End Sub
